@@ -1,0 +1,49 @@
+namespace DorsaVel.EP10
+{
+    public class TalsaliaPowerMgmt
+    {
+        public TalsaliaPowerMgmt()
+        {
+        }
+
+        /// <summary>
+        /// Enum values go through as integers, and the native result code is returned without
+        /// change or exception.
+        /// </summary>
+        public int SetPower(PeripheralTypes peripheral, Manufacturers manufacturer, Interfaces interfaceType, bool powerValue)
+        {
+            return TalsaliaPowerMgmtNative.SetPower((int)peripheral, (int)manufacturer, (int)interfaceType, powerValue);
+        }
+
+        public int GetPower(PeripheralTypes peripheral, Manufacturers manufacturer, Interfaces interfaceType, ref PeripheralPowered powerStatus)
+        {
+            // Preset to Unknown (2); otherwise an unwritten status would read as On, since On is
+            // 0.
+            int iPowerStatus = (int)PeripheralPowered.Unknown;
+            int iRes = TalsaliaPowerMgmtNative.GetPower((int)peripheral, (int)manufacturer, (int)interfaceType, ref iPowerStatus);
+            powerStatus = (PeripheralPowered)iPowerStatus;
+
+            return iRes;
+        }
+
+        public int Suspend()
+        {
+            return TalsaliaPowerMgmtNative.Suspend();
+        }
+
+        public int SoftReset()
+        {
+            return TalsaliaPowerMgmtNative.SoftReset();
+        }
+
+        public int HardReset()
+        {
+            return TalsaliaPowerMgmtNative.HardReset();
+        }
+
+        public int BootToBoost()
+        {
+            return TalsaliaPowerMgmtNative.BootToBoost();
+        }
+    }
+}
