@@ -61,12 +61,12 @@ namespace Soldarix
         {
             // The delegates are keyed by entity type, so sync code holding a tblDevices entity is
             // routed to the methods below.
-            this._insertCommands.Add(typeof(Soldarix.DataEntities.tblDevices), new System.Action<Microsoft.Samples.Synchronization.ClientServices.SqlCeOfflineEntity>(this.InsertDevices));
-            this._updateCommands.Add(typeof(Soldarix.DataEntities.tblDevices), new System.Action<Microsoft.Samples.Synchronization.ClientServices.SqlCeOfflineEntity>(this.UpdateDevices));
-            this._deleteCommands.Add(typeof(Soldarix.DataEntities.tblDevices), new System.Action<Microsoft.Samples.Synchronization.ClientServices.SqlCeOfflineEntity>(this.DeleteDevices));
+            this._insertCommands.Add(typeof(Soldarix.DataEntities.tblDevices), new System.Action<Soldarix.SqlCeOfflineEntity>(this.InsertDevices));
+            this._updateCommands.Add(typeof(Soldarix.DataEntities.tblDevices), new System.Action<Soldarix.SqlCeOfflineEntity>(this.UpdateDevices));
+            this._deleteCommands.Add(typeof(Soldarix.DataEntities.tblDevices), new System.Action<Soldarix.SqlCeOfflineEntity>(this.DeleteDevices));
             // The "get" slot is filled with an existence check, not a fetch. The check matches on
             // device_id only.
-            this._getCommands.Add(typeof(Soldarix.DataEntities.tblDevices), new System.Func<Microsoft.Samples.Synchronization.ClientServices.SqlCeOfflineEntity, bool>(this.DevicesExists));
+            this._getCommands.Add(typeof(Soldarix.DataEntities.tblDevices), new System.Func<Soldarix.SqlCeOfflineEntity, bool>(this.DevicesExists));
         }
 
         #region file level override methods
@@ -154,12 +154,12 @@ namespace Soldarix
                             , tz_name = __dataReader["tz_name"] as string
                             , software_version = __dataReader["software_version"] as string
                             , software_version_url = __dataReader["software_version_url"] as string
-                            , software_check_date = (DateTime?)__dataReader["software_check_date"]
-                            , software_installed_date = (DateTime?)__dataReader["software_installed_date"]
+                            , software_check_date = __dataReader["software_check_date"] as DateTime?
+                            , software_installed_date = __dataReader["software_installed_date"] as DateTime?
                             , is_forced_install = (bool)__dataReader["is_forced_install"]
                             , is_showexit_btn = (bool)__dataReader["is_showexit_btn"]
                             , is_update_available = (bool)__dataReader["is_update_available"]
-                            , lastsync_date = (DateTime?)__dataReader["lastsync_date"]
+                            , lastsync_date = __dataReader["lastsync_date"] as DateTime?
                             , ServiceMetadata = new OfflineEntityMetadata() { IsTombstone = (bool)__dataReader["IsTombstone"], Id = __dataReader["_MetadataID"] as string }
                             };
                             entityList.Add(__tempEntity);
@@ -217,12 +217,12 @@ namespace Soldarix
                     , tz_name = __dataReader["tz_name"] as string
                     , software_version = __dataReader["software_version"] as string
                     , software_version_url = __dataReader["software_version_url"] as string
-                    , software_check_date = (DateTime?)__dataReader["software_check_date"]
-                    , software_installed_date = (DateTime?)__dataReader["software_installed_date"]
+                    , software_check_date = __dataReader["software_check_date"] as DateTime?
+                    , software_installed_date = __dataReader["software_installed_date"] as DateTime?
                     , is_forced_install = (bool)__dataReader["is_forced_install"]
                     , is_showexit_btn = (bool)__dataReader["is_showexit_btn"]
                     , is_update_available = (bool)__dataReader["is_update_available"]
-                    , lastsync_date = (DateTime?)__dataReader["lastsync_date"]
+                    , lastsync_date = __dataReader["lastsync_date"] as DateTime?
                     , ServiceMetadata = new OfflineEntityMetadata() { IsTombstone = false, Id = __dataReader["_MetadataID"] as string }
                     };
                     entityList.Add(__tempEntity);
@@ -304,9 +304,9 @@ namespace Soldarix
                         ,
                         software_version_url = __dataReader["software_version_url"] as string
                         ,
-                        software_check_date = (DateTime?)__dataReader["software_check_date"]
+                        software_check_date = __dataReader["software_check_date"] as DateTime?
                         ,
-                        software_installed_date = (DateTime?)__dataReader["software_installed_date"]
+                        software_installed_date = __dataReader["software_installed_date"] as DateTime?
                         ,
                         is_forced_install = (bool)__dataReader["is_forced_install"]
                         ,
@@ -314,7 +314,7 @@ namespace Soldarix
                         ,
                         is_update_available = (bool)__dataReader["is_update_available"]
                         ,
-                        lastsync_date = (DateTime?)__dataReader["lastsync_date"]
+                        lastsync_date = __dataReader["lastsync_date"] as DateTime?
                         ,
                         ServiceMetadata = new OfflineEntityMetadata()
                         { IsTombstone = false, Id = __dataReader["_MetadataID"] as string }

@@ -8,9 +8,11 @@ namespace Soldarix
     /// <summary>
     /// The main entry point for the application.
     /// </summary>
-    [MTAThread]
+    [STAThread]
     static void Main()
     {
+        // The same setting as the main program's: host[:port] of the sync server, put in place of ADDRESS.
+        Utility.Address = System.Configuration.ConfigurationManager.AppSettings["SyncServiceURL"];
         // ShowDialog blocks until the sync form closes. Main then returns, which ends the app.
         Sync mf = new Sync();
         mf.ShowDialog();

@@ -45,7 +45,7 @@ namespace Soldarix
                 }
             }
         }
-        public static ProgressArgs pargs = null;
+        public static ProgressArgs pargs = new ProgressArgs();
         /// <summary>
         /// Every service URL setting carries the token "ADDRESS", which each sync method replaces
         /// with this value before building the Uri.
