@@ -4,10 +4,11 @@
 set -u
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
+stubs/registry-seed.sh || exit 1
 dotnet build Soldarix.sln -nologo -v q -clp:ErrorsOnly || exit 1
 runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 xvfb=()
-[ -z "${DISPLAY:-}" ] && command -v xvfb-run >/dev/null && xvfb=(xvfb-run -a)
+[ -z "${DISPLAY:-}" ] && command -v xvfb-run >/dev/null && xvfb=(xvfb-run -a -s "-screen 0 1024x768x24")
 passed=0; failed=0; rc=0
 for dll in tests/CSharpTests/bin/Debug/CSharpTests.dll tests/VBTests/bin/Debug/VBTests.dll; do
   [ -f "$dll" ] || continue

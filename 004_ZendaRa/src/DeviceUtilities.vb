@@ -60,7 +60,7 @@ Public Class DeviceUtilities
 
         ' If the key is missing, OpenSubKey returns Nothing and the next GetValue throws
         ' NullReferenceException.
-        Dim key As RegistryKey = Registry.LocalMachine.OpenSubKey("\SYSTEM\CurrentControlSet\Control\Power")
+        Dim key As RegistryKey = Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Control\Power")
 
         Dim batterytimeout As Object = key.GetValue("BattPowerOff")
         Dim externaltimeout As Object = key.GetValue("ExtPowerOff")

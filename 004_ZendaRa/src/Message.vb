@@ -122,6 +122,7 @@ Public Class Message
         mintMessageID = MessageID
 
         ' GET THE MESSAGE FROM STORAGE : 
+        mstrMessage = String.Empty
         If mstrStorage.Trim() <> String.Empty Then
             mstrMessage = GetMessageFromStorage()
         End If
@@ -266,7 +267,7 @@ Public Class Message
                                         Select msg).SingleOrDefault()
         End Select
 
-        ' When nothing matches, mstrMessage is left as it was.
+        ' When nothing matches, mstrMessage stays empty (GetMessage cleared it).
         If GetMessageXmlElement IsNot Nothing Then
             ' The text comes from a child element also named Message inside the matched entry.
             ' If that child is missing, Nothing results, which the caller treats as empty and

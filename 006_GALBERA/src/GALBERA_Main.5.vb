@@ -806,10 +806,10 @@ Partial Public Class GALBERA_Main
 
             ogrSat.DrawEllipse( _
                                 oPen, _
-                                     Fix(nCenterX - nDia), _
-                                     Fix(nCenterY - nDia), _
-                                        Fix(2 * nDia), _
-                                        Fix(2 * nDia))
+                                     CInt(Fix(nCenterX - nDia)), _
+                                     CInt(Fix(nCenterY - nDia)), _
+                                        CInt(Fix(2 * nDia)), _
+                                        CInt(Fix(2 * nDia)))
         Next
         ogrSat.DrawLine(oPen, nCenterX - 3, nCenterY, nCenterX + 3, nCenterY)
         ogrSat.DrawLine(oPen, nCenterX, nCenterY - 3, nCenterX, nCenterY + 3)

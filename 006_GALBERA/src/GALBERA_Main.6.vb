@@ -421,7 +421,6 @@ Partial Public Class GALBERA_Main
 
     Private Sub moMapquest_MapLoadError(ByVal sError As String) Handles moMapquest.MapLoadError
         AddDebugInvoke("Error:" + sError)
-        moMapquest = Nothing
     End Sub
 
     Private Sub moMapquest_MapRetrieveStart() Handles moMapquest.MapRetrieveStart
@@ -468,7 +467,7 @@ Partial Public Class GALBERA_Main
         Dim oLargeMap As Bitmap
         Dim oMapInfo As UpdateMap = CType(map, UpdateMap)
         Try
-            oLargeMap = New Bitmap(oMapInfo.psMapLoc)
+            oLargeMap = New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(oMapInfo.psMapLoc)))
         Catch ex As Exception
             Return
         End Try
@@ -501,7 +500,7 @@ Partial Public Class GALBERA_Main
         End If
 
         moMapquest = New YahooMap
-        If Not moMapquest.RequestNewMapASync(txtLongitude.Text, txtLatitude.Text, moOptions.pnMapZoomLevel, moOptions.pnMapWidth, moOptions.pnMapHeight) Then
+        If Not moMapquest.RequestNewMapASync(txtLongitude.Text, txtLatitude.Text, CStr(moOptions.pnMapZoomLevel), CStr(moOptions.pnMapWidth), CStr(moOptions.pnMapHeight)) Then
             AddDebugInvoke("Error refreshing map")
         End If
     End Sub

@@ -242,7 +242,7 @@ End Class
 
 Public Class GALBERA_Options
     Public psExportPath As String = ""
-    Public penuExportType As eExportType = GALBERA.GALBERA_Options.eExportType.eExportType_Disabled
+    Public penuExportType As eExportType = GALBERA_Options.eExportType.eExportType_Disabled
     Public psExportIP As String = "10.96.10.168"
     Public pnExportPort As Integer = 9100
     Public psExportIPID As String = "GALBERA"
@@ -262,7 +262,7 @@ Public Class GALBERA_Options
     Public pnSpeedUnits As Integer = 0
     Public pnAltitudeUnits As Integer = 0
     Public pnTotalWaitTime As Int64 = 5000
-    Public penuWAAS As eWAASState = GALBERA.GALBERA_Options.eWAASState.eWAASState_Default
+    Public penuWAAS As eWAASState = GALBERA_Options.eWAASState.eWAASState_Default
     Public pnDefaultView As Integer = 0
     Public penuExportPeriod As eExportPeriod = GALBERA_Options.eExportPeriod.eExportPeriod_Distance
     Public pdExportPerionLogitude As Double = 0.0001
@@ -383,6 +383,8 @@ Public Class GALBERA_Options
                         psExportIP = sSplit(1).Trim
                     Case "ExportPort".ToUpper
                         pnExportPort = CLng(sSplit(1).Trim)
+                    Case "ExportIPID".ToUpper
+                        psExportIPID = sSplit(1).Trim
                     Case "ComPort".ToUpper
                         pnComPort = CLng(sSplit(1).Trim)
                     Case "MapZoomLevel".ToUpper
@@ -444,9 +446,9 @@ Public Class GALBERA_Options
 
     End Sub
     Public Function ConfigFile() As String
-            ' CodeBase points at the program file, so the settings file lives beside it, e.g.
+            ' Location points at the program file, so the settings file lives beside it, e.g.
             ' "\Program Files\GALBERA\GALBERA.exe" gives "\Program Files\GALBERA\GALBERA.txt".
-            Dim sRet = Path.GetDirectoryName([Assembly].GetExecutingAssembly().GetName().CodeBase)
+            Dim sRet = Path.GetDirectoryName([Assembly].GetExecutingAssembly().Location)
             ' Adds the separator only when the directory does not already end with one.
             If sRet.Substring(sRet.Length - 1, 1) <> "\" Then sRet &= "\"
             sRet &= "GALBERA.txt"

@@ -309,7 +309,7 @@ Module GeneralLib
 
         sPath = System.IO.Path.GetDirectoryName( _
             System.Reflection.Assembly. _
-            GetExecutingAssembly.GetName().CodeBase)
+            GetExecutingAssembly.Location)
 
         ' The trailing backslash lets callers append a file name directly, as in AppPath() &
         ' "PtxSdkCommon.dll".

@@ -118,7 +118,7 @@ Public Class YahooMap
             RaiseEvent MapLoaded(sRetMapLoc)
 
         Catch ex As Exception
-            RaiseEvent MapLoadError(sRetMapLoc)
+            RaiseEvent MapLoadError(ex.Message)
         End Try
 
         mowr = Nothing

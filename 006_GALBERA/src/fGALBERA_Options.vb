@@ -26,8 +26,8 @@ Public Class fGALBERA_Options
         ' panels.
         Select Case cboExport.SelectedIndex
 
-            Case GALBERA_Options.eExportType.Network_Stream : pnIP.Visible = True
-            Case GALBERA_Options.eExportType.kml_Log : pnKML.Visible = True
+            Case GALBERA_Options.eExportType.eExportType_TCP : pnIP.Visible = True
+            Case GALBERA_Options.eExportType.eExportType_FileKML : pnKML.Visible = True
 
         End Select
 

@@ -22,7 +22,7 @@ Partial Public Class fSerialList
         Get
 
             If lstPorts.SelectedIndex >= 0 Then
-                Return CType(lstPorts.SelectedItem, GALBERA.SerialDetector.PortItem).Port
+                Return CType(lstPorts.SelectedItem, SerialDetector.PortItem).Port
             Else
                 Return "COM1:"
             End If

@@ -191,7 +191,7 @@ Public Class frmAdmin
     Private Sub btnShrink_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnShrink.Click
         Try
 
-            Sync.ClientDatabaseSchema.ShrinkDatabase()
+            Code.Sync.ClientDatabaseSchema.ShrinkDatabase()
         Catch ex As Exception
 
         End Try
@@ -200,7 +200,7 @@ Public Class frmAdmin
     Private Sub btnRepair_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRepair.Click
         Try
 
-            Sync.ClientDatabaseSchema.RepairDatabase()
+            Code.Sync.ClientDatabaseSchema.RepairDatabase()
         Catch ex As Exception
 
         End Try
@@ -208,7 +208,7 @@ Public Class frmAdmin
 
     Private Sub btnCompact_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCompact.Click
         Try
-            Sync.ClientDatabaseSchema.SetClientPassword("<database-password>")
+            Code.Sync.ClientDatabaseSchema.SetClientPassword(AppConfig.db_password)
             MessageBox.Show("Finished compacting", "Compact DB", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
         Catch ex As Exception
 

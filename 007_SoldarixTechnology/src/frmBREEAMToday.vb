@@ -81,7 +81,7 @@ Partial Public Class frmBREEAMToday
             Else
                 lblFirstName.Text = "Goodbye " & g_User.first_name & ","
             End If
-            Dim client_final As New Final.FinalHandler
+            Dim client_final As New FinalHandler
             Dim journey_final As tblBREEAM = client_final.GetLastByUser(g_User.user_guid)
             ' With no recorded journey, the panel keeps whatever values it already holds.
             If Not journey_final Is Nothing Then

@@ -23,7 +23,7 @@ Public Class frmDiagnostic
     End Sub
 
     Private Sub btnExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExit.Click
-        If Windows.Forms.MessageBox.Show("Are you sure?", "Application Exit", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
+        If System.Windows.Forms.MessageBox.Show("Are you sure?", "Application Exit", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1) = System.Windows.Forms.DialogResult.Yes Then
 
             Helpers.Win32.Upek.ScanningManager.isShutDown = True
             Application.DoEvents()
@@ -62,7 +62,7 @@ Public Class frmDiagnostic
     End Sub
 
     Private Sub btnRebuildDB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRebuildDB.Click
-        If Windows.Forms.MessageBox.Show("Are you sure? (The database will be deleted, the device will reboot, Soldarix will start and recreate the database.)", "Recreate database", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
+        If System.Windows.Forms.MessageBox.Show("Are you sure? (The database will be deleted, the device will reboot, Soldarix will start and recreate the database.)", "Recreate database", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1) = System.Windows.Forms.DialogResult.Yes Then
             File.Move(AppConfig.DatabaseFile, AppConfig.DatabaseFile.Replace(".sdf", OpenNETCF.WindowsCE.DateTimeHelper.LocalTime.ToString("yyyyMMddHHmmss") & ".sdf"))
             DeviceUtilities.ForceSoftReset()
         End If
@@ -144,7 +144,7 @@ Public Class frmDiagnostic
         Dim proc As New Process
         Try
             Dim startInfo As New ProcessStartInfo
-            startInfo.FileName = "\Program Files\SoldarixUpdate\SoldarixUpdate.exe"
+            startInfo.FileName = General.AppPath & "\..\SoldarixUpdate\SoldarixUpdate.exe"
 
             startInfo.UseShellExecute = True
             proc = Process.Start(startInfo)

@@ -545,7 +545,7 @@ Public Class frmHome
             Dim startInfo As New ProcessStartInfo()
 
             'filename
-            startInfo.FileName = "\Program Files\SoldarixUpdate\SoldarixUpdate.exe"
+            startInfo.FileName = General.AppPath & "\..\SoldarixUpdate\SoldarixUpdate.exe"
 
             'Use the shell to start the new exe
             startInfo.UseShellExecute = True
@@ -694,7 +694,7 @@ Public Class frmHome
 
     Public Sub UpdateProgressBar(ByVal sender As Object, ByVal e As ProgressArgs)
         percent = e.percentage
-        Me.Invoke(New EventHandler(AddressOf UpdatePB), New Object() {e})
+        Me.Invoke(New EventHandler(AddressOf UpdatePB), New Object() {e, EventArgs.Empty})
     End Sub
 
     Public Sub UpdatePB(ByVal sender As Object, ByVal e As EventArgs)

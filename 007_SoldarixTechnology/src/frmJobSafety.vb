@@ -64,7 +64,7 @@ Public Class frmJobSafety
             Cursor.Show()
 
             Select Case g_User.user_type_id
-                Case 1, 2
+                Case 1
                     g_User.user_type_id = 1
                 Case 5
                     g_User.user_type_id = 5

@@ -35,6 +35,13 @@ Partial Public Class frmSignature
         AddHandler Me.Load, AddressOf Page_Load
     End Sub
 
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        imgLogo.Image = New Bitmap(Code.Utilities.General.AppLogoPathLrg)
+        imgBack.Image = New Bitmap(Code.Utilities.General.AppBtnBackPath)
+        imgNext.Image = New Bitmap(Code.Utilities.General.AppBtnFinishPath)
+        imgSignature.BackgroundImage = New Bitmap(Code.Utilities.General.AppBgSignHerePath)
+    End Sub
+
     Private Sub frmSignature_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         ' Each activation starts with an empty signature and Next hidden.
         Me.imgSignature.Clear()

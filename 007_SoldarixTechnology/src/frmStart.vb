@@ -27,6 +27,10 @@ Partial Public Class frmStart
     Private Delegate Sub SetFingerPrintCallback(ByVal bmp As Bitmap)
     Private Delegate Sub SearchFingerPrintsDelegate()
 
+    ' The sensor keeps only the callbacks' function pointers; these fields keep their delegates alive.
+    Private _fingerAvailable As DorsaVel.ClsUpek.OnFingerPrintAvailableEventHandler = AddressOf ReceivedFingerprint
+    Private _fingerAvailableMemory As DorsaVel.ClsUpek.OnFingerPrintAvailableMemoryEventHandler = AddressOf ReceivedFingerprint
+
     ''' <summary>
     ''' Version 5 and above closes the reader. Older sensors stop the background worker instead.
     ''' </summary>
@@ -84,7 +88,7 @@ Partial Public Class frmStart
                             SoldarixException.WriteSyncFrequencyFile(s)
                         End If
                         ' ReceivedFingerprint loads the bitmap from this same file.
-                        ScanningManager.UpekReader.FileName = Utilities.General.AppPath & "\Library\Images\FingerPrint.bmp"
+                        ScanningManager.UpekReader.FileName = Utilities.General.AppPath & "/Library/Images/FingerPrint.bmp"
                         ScanningManager.Quality = 50
 
                         Dim err As DorsaVel.RCPC
@@ -155,9 +159,9 @@ Partial Public Class frmStart
                     s = s & DateTimeHelper.LocalTime & " - Page_Activated - ScanningManager.UpekReader.RegisterFingerPrintAvailableEvent" & vbNewLine
                     ' Both callbacks are registered on every activation and removed on Deactivate,
                     ' so a hidden form never receives prints.
-                    ScanningManager.UpekReader.RegisterFingerPrintAvailableEvent(AddressOf ReceivedFingerprint)
+                    ScanningManager.UpekReader.RegisterFingerPrintAvailableEvent(_fingerAvailable)
 
-                    ScanningManager.UpekReader.RegisterFingerPrintAvailableMemoryEvent(AddressOf ReceivedFingerprint)
+                    ScanningManager.UpekReader.RegisterFingerPrintAvailableMemoryEvent(_fingerAvailableMemory)
 
                     s = s & DateTimeHelper.LocalTime & " - Page_Activated - ScanningManager.IsOpened = " & ScanningManager.IsOpened.ToString() & vbNewLine
                     ' After a failed open the reader is closed again, so the next activation
@@ -254,7 +258,7 @@ Partial Public Class frmStart
             If ScanningManager.IsOpened = True Then
                 Dim err As DorsaVel.RCPC = ScanningManager.UpekReader.OpenReader()
                 If err = DorsaVel.RCPC.MM_OK Then
-                    ScanningManager.UpekReader.RegisterFingerPrintAvailableEvent(AddressOf ReceivedFingerprint)
+                    ScanningManager.UpekReader.RegisterFingerPrintAvailableEvent(_fingerAvailable)
                 End If
             End If
         End If

@@ -128,7 +128,7 @@ Public Class frmUserType
         ' Returning users go back to the start screen; first-time users go back to the first-time
         ' screen.
         If Code.Utilities.General.AppUserState = 2 Then
-            frmStart.BringToFront()
+            frmStart.Show()
         Else
             frmFirstTime.Show()
         End If

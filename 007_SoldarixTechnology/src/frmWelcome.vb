@@ -9,7 +9,7 @@ Imports System.IO
 
 Public Class frmWelcome
 
-    Dim SignaturePath As String = Utilities.General.AppPath & "\Library\Images\Signatures\"
+    Dim SignaturePath As String = Utilities.General.AppPath & "/Library/Images/Signatures/"
     Private _is_set_onceonly As Boolean
 
     ''' <summary>

@@ -8,6 +8,7 @@ Public Class RegistryManager
     Enum RegKey
         HKCU = 1
         HKLM = 2
+        CurrentUser = HKCU
     End Enum
 
     Public Shared HWND_BROADCAST As IntPtr = New IntPtr(&HFFFF)

@@ -18,3 +18,13 @@ Public Enum UserTypes
     CollectionDelivery = 5
 End Enum
 End Namespace
+
+''' <summary>
+''' The user type values the forms name as Constants.UserType, taken from Code.UserTypes.
+''' </summary>
+Public Class Constants
+    Public Enum UserType
+        LabourOnly = Code.UserTypes.SubContractorLabourOnly
+        Bonofide = Code.UserTypes.SubContractorBonafide
+    End Enum
+End Class

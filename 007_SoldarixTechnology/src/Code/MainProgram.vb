@@ -11,9 +11,9 @@ Public Module Program
     ''' <summary>
     ''' The main entry point for the application.
     ''' </summary>
-    <MTAThread()> _
+    <STAThread()> _
     Sub Main()
-        Application.Run(New frmHome)
+        Application.Run(frmHome)
     End Sub
 
 End Module

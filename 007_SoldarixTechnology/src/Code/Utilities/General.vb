@@ -108,6 +108,32 @@ Public Class General
         HealthSafety = 4
         Sync = 5
     End Enum
+    ''' <summary>
+    ''' Names the forms use for the ApplicationUserState values their checks expect.
+    ''' </summary>
+    Public Enum UserState
+        HasNoLocationUser = ApplicationUserState.NewLocation
+        Sponsor = ApplicationUserState.NewLocation
+        HasNotLoggedOut = ApplicationUserState.HealthSafety
+        EditMode = ApplicationUserState.HealthSafety
+    End Enum
+
+    Public Enum eUserState
+        SelfRegister = ApplicationUserState.NewUser
+        ClientSelfRegister = ApplicationUserState.NewUser
+        Submitter = ApplicationUserState.NewUser
+        Extension = ApplicationUserState.NewLocation
+    End Enum
+
+    Public Enum FormState
+        Home = ApplicationUserState.Normal
+        FirstTime = ApplicationUserState.NewUser
+    End Enum
+
+    Public Enum Enum_UserState
+        LoggedOut = ApplicationUserState.Normal
+    End Enum
+
     Public Enum VideoPowerState
         VideoPowerOn = 1
         VideoPowerStandBy = 2
@@ -122,22 +148,23 @@ Public Class General
     ''' Every path below is built from AppPath while the class initialises, and shared fields
     ''' initialise in the order written, so AppPath must stay above them.
     ''' </summary>
-    Public Shared AppPath As String = Path.GetDirectoryName([Assembly].GetExecutingAssembly().GetName().CodeBase)
+    Public Shared AppPath As String = Path.GetDirectoryName(New Uri([Assembly].GetExecutingAssembly().GetName().CodeBase).LocalPath)
 
-    Public Shared AppLogoPathSml As String = AppPath & "\Library\Images\soldarix_logo.gif"
-    Public Shared AppLogoPathSmlTxt As String = AppPath & "\Library\Images\soldarix_logo_txt.gif"
-    Public Shared AppLogoPathLrg As String = AppPath & "\Library\Images\soldarix_logo.gif"
+    ' Forward slashes: GDI+ opens these image files itself, outside MONO_IOMAP.
+    Public Shared AppLogoPathSml As String = AppPath & "/Library/Images/soldarix_logo.gif"
+    Public Shared AppLogoPathSmlTxt As String = AppPath & "/Library/Images/soldarix_logo_txt.gif"
+    Public Shared AppLogoPathLrg As String = AppPath & "/Library/Images/soldarix_logo.gif"
 
-    Public Shared AppBtnBackPath As String = AppPath & "\Library\Images\Buttons\arrow-bg-back.gif"
-    Public Shared AppBtnNextPath As String = AppPath & "\Library\Images\Buttons\arrow-bg-next.gif"
-    Public Shared AppBtnFinishPath As String = AppPath & "\Library\Images\Buttons\finish-bg.gif"
+    Public Shared AppBtnBackPath As String = AppPath & "/Library/Images/Buttons/arrow-bg-back.gif"
+    Public Shared AppBtnNextPath As String = AppPath & "/Library/Images/Buttons/arrow-bg-next.gif"
+    Public Shared AppBtnFinishPath As String = AppPath & "/Library/Images/Buttons/finish-bg.gif"
 
-    Public Shared AppBtnNormal As String = AppPath & "\Library\Images\Buttons\btn_normal.gif"
-    Public Shared AppBtnSelected As String = AppPath & "\Library\Images\Buttons\btn_selected.gif"
+    Public Shared AppBtnNormal As String = AppPath & "/Library/Images/Buttons/btn_normal.gif"
+    Public Shared AppBtnSelected As String = AppPath & "/Library/Images/Buttons/btn_selected.gif"
 
-    Public Shared AppBtnHomePath As String = AppPath & "\Library\Images\home.png"
-    Public Shared AppBgTabVGAPath As String = AppPath & "\Library\Images\Tabs\BackgroundVGA.png"
-    Public Shared AppBgSignHerePath As String = AppPath & "\Library\Images\sign-here.gif"
+    Public Shared AppBtnHomePath As String = AppPath & "/Library/Images/home.png"
+    Public Shared AppBgTabVGAPath As String = AppPath & "/Library/Images/Tabs/BackgroundVGA.png"
+    Public Shared AppBgSignHerePath As String = AppPath & "/Library/Images/sign-here.gif"
 
     Public Shared AppThemePath As String = AppPath & "\library\themes\sigsafe.tsk"
     Public Shared AppSoundError As String = AppPath & "\Library\Sounds\chimes.wav"
@@ -485,9 +512,10 @@ Public Class General
         Try
 
             Dim request As WebRequest = WebRequest.Create(remoteFilename)
-            request.ContentType = "POST"
+            request.Method = "POST"
 
             If request IsNot Nothing Then
+                outStream = request.GetRequestStream()
                 If outStream IsNot Nothing Then
                     inStream = iStream
                     Dim bufferRead(1024 - 1) As Byte
@@ -498,7 +526,8 @@ Public Class General
                         totalbytes += bytesRead
                         RaiseEvent evtUploading(totalbytes)
                     Loop While bytesRead > 0
-
+                    outStream.Close()
+                    response = request.GetResponse()
                 End If
             End If
 
@@ -694,6 +723,37 @@ Public Class General
 
         Finally
             conn.Close()
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' The first-time or major-version sync: the client database (the file cn names) is created anew
+    ''' and filled from the server (tblVersion included) while frmSyncProgress shows the progress.
+    ''' Any failure gives False.
+    ''' </summary>
+    Public Shared Function DownloadDatabase(ByVal cn As SqlCeConnection) As Boolean
+        Try
+            Cursor.Current = Cursors.WaitCursor
+            frmSyncProgress.Show()
+            Application.DoEvents()
+
+            BindNetworkImmediate()
+            Code.Sync.ClientDatabaseSchema.RecreateClientDatabase()
+            DataStoreHelper.InitializeDataStore()
+
+            AddHandler Utility.Progress, AddressOf frmSyncProgress.UpdateProgressBar
+            Try
+                Utility.SyncAll()
+            Finally
+                RemoveHandler Utility.Progress, AddressOf frmSyncProgress.UpdateProgressBar
+            End Try
+
+            Return True
+        Catch ex As Exception
+            frmSyncProgress.Close()
+            Return False
+        Finally
+            Cursor.Current = Cursors.Default
         End Try
     End Function
 
