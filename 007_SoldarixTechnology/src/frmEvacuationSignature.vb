@@ -10,7 +10,7 @@ Imports OpenNETCF.WindowsCE
 Public Class frmEvacuationSignature
 
 #Region "Properties"
-    Dim SignaturePath As String = General.AppPath & "\Library\Images\Signatures\"
+    Dim SignaturePath As String = General.AppPath & "/Library/Images/Signatures/"
 
 #End Region
 

@@ -12,7 +12,7 @@ Partial Public Class frmSignature
     ''' <summary>
     ''' Ends with a backslash. Path.Combine appends the file name to it.
     ''' </summary>
-    Dim SignaturePath As String = Code.Utilities.General.AppPath & "\Library\Images\Signatures\"
+    Dim SignaturePath As String = Code.Utilities.General.AppPath & "/Library/Images/Signatures/"
 
     ''' <summary>
     ''' Refreshes the clock label whenever the system clock time changes.

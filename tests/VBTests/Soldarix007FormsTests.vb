@@ -124,26 +124,6 @@ Public Class Soldarix007FormsTests
         Return pin
     End Function
 
-    Private Shared Function FingerData() As String
-        Dim d As String = AppDomain.CurrentDomain.BaseDirectory
-        While Not Directory.Exists(Path.Combine(d, "stubs/data/fingers"))
-            d = Path.GetDirectoryName(d.TrimEnd("/"c))
-        End While
-        Return Path.Combine(d, "stubs/data/fingers")
-    End Function
-
-    Private Function Template(ByVal image As String) As Byte()
-        Using bmp As New Drawing.Bitmap(Path.Combine(_dir, image))
-            Return New Fingerprint(bmp).ExportTemplate(TemplateFormat.Ansi)
-        End Using
-    End Function
-
-    ''' <summary>Lays a finger on the sensor: the stand-in takes the press file whole.</summary>
-    Private Sub Press(ByVal image As String)
-        File.WriteAllText(Path.Combine(_dir, "press.tmp"), image)
-        File.Move(Path.Combine(_dir, "press.tmp"), Path.Combine(_dir, "press"))
-    End Sub
-
     ''' <summary>Runs the UI thread's messages, which the sensor callbacks are invoked through.</summary>
     Private Shared Sub Pump(ByVal ms As Integer)
         Dim until As DateTime = DateTime.Now.AddMilliseconds(ms)

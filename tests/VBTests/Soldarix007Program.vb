@@ -112,12 +112,4 @@ Friend Module Soldarix007Program
         home.Close()
     End Sub
 
-    Private Function FingerData() As String
-        Dim d As String = AppDomain.CurrentDomain.BaseDirectory
-        While Not Directory.Exists(Path.Combine(d, "stubs/data/fingers"))
-            d = Path.GetDirectoryName(d.TrimEnd("/"c))
-        End While
-        Return Path.Combine(d, "stubs/data/fingers")
-    End Function
-
 End Module

@@ -208,12 +208,6 @@ Public Class Soldarix007SignInTests
         c.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(c, {e})
     End Sub
 
-    ''' <summary>007's default instance of a form (My.Forms, one set per thread).</summary>
-    Private Shared Function Screen(ByVal name As String) As Form
-        Dim forms As Object = GetType(frmStart).Assembly.GetType("Soldarix.Technology.My.MyProject").GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
-        Return CType(forms.GetType().GetProperty(name).GetValue(forms), Form)
-    End Function
-
     ''' <summary>
     ''' Runs a user's steps on a UI thread of their own, so each test meets new default forms; message
     ''' boxes (the program's error box) are answered and fail the test with the logged error. The sensor
@@ -259,50 +253,6 @@ Public Class Soldarix007SignInTests
     Private Shared Function LoggedErrors() As String
         Return String.Join("; ", Rows("SELECT error_message, exception_message FROM tblDeviceErrors").Select(Function(r) r(0).ToString() & " (" & r(1).ToString() & ")"))
     End Function
-
-    Private Shared Function Rows(ByVal sql As String) As List(Of Object())
-        Dim list As New List(Of Object())
-        Using cn As New SqlCeConnection(AppConfig.conn_sigsafe)
-            cn.Open()
-            Using rdr As SqlCeDataReader = New SqlCeCommand(sql, cn).ExecuteReader()
-                While rdr.Read()
-                    Dim values(rdr.FieldCount - 1) As Object
-                    rdr.GetValues(values)
-                    list.Add(values)
-                End While
-            End Using
-        End Using
-        Return list
-    End Function
-
-    Private Shared Function FingerData() As String
-        Dim d As String = AppDomain.CurrentDomain.BaseDirectory
-        While Not Directory.Exists(Path.Combine(d, "stubs/data/fingers"))
-            d = Path.GetDirectoryName(d.TrimEnd("/"c))
-        End While
-        Return Path.Combine(d, "stubs/data/fingers")
-    End Function
-
-    Private Function Template(ByVal image As String) As Byte()
-        Using bmp As New Drawing.Bitmap(Path.Combine(_dir, image))
-            Return New Fingerprint(bmp).ExportTemplate(TemplateFormat.Ansi)
-        End Using
-    End Function
-
-    ''' <summary>Lays a finger on the sensor: the stand-in takes the press file whole.</summary>
-    Private Sub Press(ByVal image As String)
-        File.WriteAllText(Path.Combine(_dir, "press.tmp"), image)
-        File.Move(Path.Combine(_dir, "press.tmp"), Path.Combine(_dir, "press"))
-    End Sub
-
-    ''' <summary>Runs the UI thread's messages for a moment, letting the sensor's callbacks finish.</summary>
-    Private Shared Sub Settle()
-        Dim until As DateTime = DateTime.Now.AddMilliseconds(300)
-        Do
-            Application.DoEvents()
-            Thread.Sleep(10)
-        Loop While DateTime.Now < until
-    End Sub
 
 #End Region
 

@@ -64,6 +64,22 @@ Friend Module Soldarix007Ui
         File.Move(Path.Combine(dir, "press.tmp"), Path.Combine(dir, "press"))
     End Sub
 
+    ''' <summary>The sample finger images, stubs/data/fingers, found up from the test's folder.</summary>
+    Friend Function FingerData() As String
+        Dim d As String = AppDomain.CurrentDomain.BaseDirectory
+        While Not Directory.Exists(Path.Combine(d, "stubs/data/fingers"))
+            d = Path.GetDirectoryName(d.TrimEnd("/"c))
+        End While
+        Return Path.Combine(d, "stubs/data/fingers")
+    End Function
+
+    ''' <summary>The ANSI template the matcher stand-in makes of an image in UPEK_FINGER_DIR, as frmFingerRegister stores it.</summary>
+    Friend Function Template(ByVal image As String) As Byte()
+        Using bmp As New Drawing.Bitmap(Path.Combine(Environment.GetEnvironmentVariable("UPEK_FINGER_DIR"), image))
+            Return New Innovatrics.IEngine.Fingerprint(bmp).ExportTemplate(Innovatrics.IEngine.TemplateFormat.Ansi)
+        End Using
+    End Function
+
     ''' <summary>The rows a query gives on the program's own database (conn_sigsafe).</summary>
     Friend Function Rows(ByVal sql As String) As List(Of Object())
         Dim list As New List(Of Object())
