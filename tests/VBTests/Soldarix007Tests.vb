@@ -86,8 +86,6 @@ Public Class Soldarix007Tests
                             Dim pick = buttons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = answer AndAlso f.Text = "First Time Run")
                             If pick Is Nothing Then pick = buttons.First()
                             pick.PerformClick()
-                        ElseIf TypeOf f Is frmSyncProgress AndAlso f.Visible Then
-                            progress = True
                         End If
                     Next
                     Dim home = Application.OpenForms.OfType(Of frmHome)().FirstOrDefault()
@@ -112,6 +110,8 @@ Public Class Soldarix007Tests
                     Next
                 End Try
             End Sub
+        ' The progress screen may come and go between two ticks: its default instance says when it shows.
+        AddHandler Screen("frmSyncProgress").VisibleChanged, Sub(f, e) progress = progress OrElse CType(f, Form).Visible
         timer.Start()
         Code.Program.Main()
         timer.Dispose()
