@@ -20,25 +20,37 @@ Friend Module Soldarix007Program
     ''' <summary>The sync server stand-in's data file in this run; a holder's Shared Seed(file), if it has one, adds rows to it before the first sync (the finger images are in UPEK_FINGER_DIR by then).</summary>
     Friend ServerData As String
 
-    ''' <summary>Runs the job in a new domain whose config names a free port for the sync server.</summary>
+    ''' <summary>Runs the job in a new domain whose config names a free port for the sync server and a database of its own.</summary>
     Friend Sub InOwnDomain(ByVal holder As Type, ByVal job As String)
+        ' The program's database of its own, apart from other runs of the 007 tests.
+        Dim db = Path.Combine(Path.GetTempPath(), "run007-" & Guid.NewGuid().ToString("N") & ".sdf")
+        InNewDomain(job, db, AddressOf RunJob, "job", job, "holder", holder.AssemblyQualifiedName)
+        File.Delete(db)
+    End Sub
+
+    ''' <summary>
+    ''' Runs callback in a new domain (named name, with the given data pairs) whose config is this project's with a
+    ''' free port for the sync server stand-in (domain data "port") and, unless db is Nothing, that database.
+    ''' A "failure" the callback leaves in the domain's data fails the test.
+    ''' </summary>
+    Friend Sub InNewDomain(ByVal name As String, ByVal db As String, ByVal callback As CrossAppDomainDelegate, ParamArray data() As String)
         Dim free As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         free.Start()
         Dim port = CType(free.LocalEndpoint, Net.IPEndPoint).Port
         free.Stop()
         Dim setup = AppDomain.CurrentDomain.SetupInformation
         Dim config = Path.GetTempFileName()
-        ' The program's database of its own, apart from other runs of the 007 tests.
-        Dim db = Path.Combine(Path.GetTempPath(), "run007-" & Guid.NewGuid().ToString("N") & ".sdf")
-        File.WriteAllText(config, File.ReadAllText(setup.ConfigurationFile).Replace("127.0.0.1:18731", "127.0.0.1:" & port).Replace("APPPATH\Library\Database\sigsafe.sdf", db))
+        Dim text = File.ReadAllText(setup.ConfigurationFile).Replace("127.0.0.1:18731", "127.0.0.1:" & port)
+        If db IsNot Nothing Then text = text.Replace("APPPATH\Library\Database\sigsafe.sdf", db)
+        File.WriteAllText(config, text)
         setup.ConfigurationFile = config
-        Dim domain = AppDomain.CreateDomain(job, Nothing, setup)
-        domain.SetData("job", job)
-        domain.SetData("holder", holder.AssemblyQualifiedName)
+        Dim domain = AppDomain.CreateDomain(name, Nothing, setup)
+        For i = 0 To data.Length - 1 Step 2
+            domain.SetData(data(i), data(i + 1))
+        Next
         domain.SetData("port", port)
-        domain.DoCallBack(AddressOf RunJob)
+        domain.DoCallBack(callback)
         File.Delete(config)
-        File.Delete(db)
         Dim failure = CStr(domain.GetData("failure"))
         If failure IsNot Nothing Then Assert.Fail(failure)
     End Sub

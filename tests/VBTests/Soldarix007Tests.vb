@@ -21,21 +21,7 @@ Public Class Soldarix007Tests
 
     ''' <summary>Runs the scenario in a new domain whose config names a free port for the sync server.</summary>
     Private Shared Sub InOwnDomain(ByVal scenario As String)
-        Dim free As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        free.Start()
-        Dim port = CType(free.LocalEndpoint, Net.IPEndPoint).Port
-        free.Stop()
-        Dim setup = AppDomain.CurrentDomain.SetupInformation
-        Dim config = Path.Combine(Path.GetTempPath(), "soldarix007-" & Guid.NewGuid().ToString("N") & ".config")
-        File.WriteAllText(config, File.ReadAllText(setup.ConfigurationFile).Replace("127.0.0.1:18731", "127.0.0.1:" & port))
-        setup.ConfigurationFile = config
-        Dim domain = AppDomain.CreateDomain(scenario, Nothing, setup)
-        domain.SetData("scenario", scenario)
-        domain.SetData("port", port)
-        domain.DoCallBack(AddressOf RunScenario)
-        File.Delete(config)
-        Dim failure = CStr(domain.GetData("failure"))
-        If failure IsNot Nothing Then Assert.Fail(failure)
+        Soldarix007Program.InNewDomain(scenario, Nothing, AddressOf RunScenario, "scenario", scenario)
     End Sub
 
     Private Shared Sub RunScenario()
