@@ -108,20 +108,23 @@ namespace System.Data.SqlServerCe
 
         public override int ExecuteNonQuery()
         {
-            if (TSql.IsAddDefault(CommandText))
+            using (Hold())
             {
-                TSql.AddDefault(this, CommandText);
-                return 0;
-            }
-            using (SqliteCommand cmd = Build(CommandText))
-            {
-                try
+                if (TSql.IsAddDefault(CommandText))
                 {
-                    return cmd.ExecuteNonQuery();
+                    TSql.AddDefault(this, CommandText);
+                    return 0;
                 }
-                catch (SqliteException e)
+                using (SqliteCommand cmd = Build(CommandText))
                 {
-                    throw SqlCeException.From(e);
+                    try
+                    {
+                        return cmd.ExecuteNonQuery();
+                    }
+                    catch (SqliteException e)
+                    {
+                        throw SqlCeException.From(e);
+                    }
                 }
             }
         }
@@ -142,23 +145,33 @@ namespace System.Data.SqlServerCe
 
         public new SqlCeDataReader ExecuteReader(CommandBehavior behavior)
         {
-            SqliteCommand cmd = Build(CommandText);
-            try
+            using (Hold())
             {
-                var reader = new SqlCeDataReader(cmd.ExecuteReader(behavior), cmd, _connection);
-                _readers.Add(reader);
-                return reader;
-            }
-            catch (SqliteException e)
-            {
-                cmd.Dispose();
-                throw SqlCeException.From(e);
+                SqliteCommand cmd = Build(CommandText);
+                try
+                {
+                    var reader = new SqlCeDataReader(cmd.ExecuteReader(behavior), cmd, _connection);
+                    _readers.Add(reader);
+                    return reader;
+                }
+                catch (SqliteException e)
+                {
+                    cmd.Dispose();
+                    throw SqlCeException.From(e);
+                }
             }
         }
 
         protected override DbDataReader ExecuteDbDataReader(CommandBehavior behavior)
         {
             return ExecuteReader(behavior);
+        }
+
+        /// <summary>Holds the connection's gate while a call runs on its SQLite handle (see SqlCeConnection.cs); no
+        /// connection, nothing to hold (Build says so).</summary>
+        private IDisposable Hold()
+        {
+            return _connection != null ? _connection.Hold() : null;
         }
 
         /// <summary>Runs plain SQL on this command's connection (used by the T-SQL emulation).</summary>

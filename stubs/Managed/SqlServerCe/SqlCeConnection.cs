@@ -10,11 +10,15 @@
 // values come back typed by the declared column type (int, bit, uniqueidentifier, datetime, decimal, real, image).
 // Like SQL CE, opening a missing file throws SqlCeException and opening a disposed connection throws
 // ObjectDisposedException. T-SQL the code holds is rewritten for SQLite in TSql.cs.
+// Threads: each command, reader or transaction call holds the connection's gate shared, so calls on several threads
+// run together as before; Open and Close hold it alone, so a Close from another thread waits for the running calls,
+// and a call after the close gets the managed exception (the connection or reader is closed), never a native crash.
 using System;
 using System.Collections.Generic;
 using System.Data;
 using System.Data.Common;
 using System.IO;
+using System.Threading;
 using Mono.Data.Sqlite;
 
 namespace System.Data.SqlServerCe
@@ -27,6 +31,7 @@ namespace System.Data.SqlServerCe
         internal SqlCeTransaction CurrentTransaction;
         /// <summary>Readers still open on this connection; Close ends them, which frees their SQLite locks.</summary>
         internal readonly List<SqlCeDataReader> Readers = new List<SqlCeDataReader>();
+        private readonly ReaderWriterLockSlim _gate = new ReaderWriterLockSlim(LockRecursionPolicy.SupportsRecursion);
 
         public SqlCeConnection()
         {
@@ -61,7 +66,7 @@ namespace System.Data.SqlServerCe
 
         public override ConnectionState State
         {
-            get { return _inner != null && _inner.State == ConnectionState.Open ? ConnectionState.Open : ConnectionState.Closed; }
+            get { SqliteConnection inner = _inner; return inner != null && inner.State == ConnectionState.Open ? ConnectionState.Open : ConnectionState.Closed; }
         }
 
         internal SqliteConnection Inner
@@ -76,16 +81,19 @@ namespace System.Data.SqlServerCe
 
         public override void Open()
         {
-            if (_disposed)
-                throw new ObjectDisposedException(GetType().Name);
-            if (State == ConnectionState.Open)
-                throw new InvalidOperationException("The connection is already open.");
-            string file = Database;
-            if (string.IsNullOrEmpty(file))
-                throw new InvalidOperationException("The ConnectionString property has not been initialized.");
-            if (!File.Exists(file))
-                throw new SqlCeException("The database file cannot be found. Check the path to the database. [ Data Source = " + file + " ]", 25046);
-            _inner = OpenSqlite(file, true);
+            using (Hold(true))
+            {
+                if (_disposed)
+                    throw new ObjectDisposedException(GetType().Name);
+                if (State == ConnectionState.Open)
+                    throw new InvalidOperationException("The connection is already open.");
+                string file = Database;
+                if (string.IsNullOrEmpty(file))
+                    throw new InvalidOperationException("The ConnectionString property has not been initialized.");
+                if (!File.Exists(file))
+                    throw new SqlCeException("The database file cannot be found. Check the path to the database. [ Data Source = " + file + " ]", 25046);
+                _inner = OpenSqlite(file, true);
+            }
         }
 
         internal static SqliteConnection OpenSqlite(string file, bool failIfMissing)
@@ -109,18 +117,21 @@ namespace System.Data.SqlServerCe
 
         public override void Close()
         {
-            SqlCeDataReader[] readers;
-            lock (Readers)
-                readers = Readers.ToArray();
-            foreach (SqlCeDataReader reader in readers)
-                reader.Close();
-            if (_inner != null)
+            using (Hold(true))
             {
-                _inner.Close();
-                _inner.Dispose();
-                _inner = null;
+                SqlCeDataReader[] readers;
+                lock (Readers)
+                    readers = Readers.ToArray();
+                foreach (SqlCeDataReader reader in readers)
+                    reader.Close();
+                if (_inner != null)
+                {
+                    _inner.Close();
+                    _inner.Dispose();
+                    _inner = null;
+                }
+                CurrentTransaction = null;
             }
-            CurrentTransaction = null;
         }
 
         protected override void Dispose(bool disposing)
@@ -131,6 +142,31 @@ namespace System.Data.SqlServerCe
                 _disposed = true;
             }
             base.Dispose(disposing);
+        }
+
+        /// <summary>Holds the gate (see the header) until disposed: shared for a call, alone for Open and Close.</summary>
+        internal IDisposable Hold(bool alone = false)
+        {
+            if (alone)
+                _gate.EnterWriteLock();
+            else
+                _gate.EnterReadLock();
+            return new Release(alone ? (Action)_gate.ExitWriteLock : _gate.ExitReadLock);
+        }
+
+        private sealed class Release : IDisposable
+        {
+            private readonly Action _exit;
+
+            internal Release(Action exit)
+            {
+                _exit = exit;
+            }
+
+            public void Dispose()
+            {
+                _exit();
+            }
         }
 
         public override void ChangeDatabase(string databaseName)
@@ -145,7 +181,8 @@ namespace System.Data.SqlServerCe
 
         public new SqlCeTransaction BeginTransaction(IsolationLevel isolationLevel)
         {
-            CurrentTransaction = new SqlCeTransaction(this, Inner.BeginTransaction());
+            using (Hold())
+                CurrentTransaction = new SqlCeTransaction(this, Inner.BeginTransaction());
             return CurrentTransaction;
         }
 
@@ -241,10 +278,13 @@ namespace System.Data.SqlServerCe
                 throw new InvalidOperationException("The transaction has already been committed or rolled back.");
             try
             {
-                if (commit)
-                    _inner.Commit();
-                else
-                    _inner.Rollback();
+                using (_connection.Hold())
+                {
+                    if (commit)
+                        _inner.Commit();
+                    else
+                        _inner.Rollback();
+                }
             }
             catch (SqliteException e)
             {

@@ -29,23 +29,26 @@ namespace System.Data.SqlServerCe
         /// date text becomes a DateTime and a 64-bit integer that fits becomes an Int32, as SQL CE gives them.</summary>
         public override object GetValue(int ordinal)
         {
-            object value;
-            try
+            using (_connection.Hold())
             {
-                value = _inner.GetValue(ordinal);
-            }
-            catch (SqliteException e)
-            {
-                throw SqlCeException.From(e);
-            }
-            if (!string.IsNullOrEmpty(_inner.GetDataTypeName(ordinal)))
+                object value;
+                try
+                {
+                    value = _inner.GetValue(ordinal);
+                }
+                catch (SqliteException e)
+                {
+                    throw SqlCeException.From(e);
+                }
+                if (!string.IsNullOrEmpty(_inner.GetDataTypeName(ordinal)))
+                    return value;
+                string text = value as string;
+                if (text != null && DateText.IsMatch(text))
+                    return DateTime.Parse(text, CultureInfo.InvariantCulture);
+                if (value is long && (long)value >= int.MinValue && (long)value <= int.MaxValue)
+                    return (int)(long)value;
                 return value;
-            string text = value as string;
-            if (text != null && DateText.IsMatch(text))
-                return DateTime.Parse(text, CultureInfo.InvariantCulture);
-            if (value is long && (long)value >= int.MinValue && (long)value <= int.MaxValue)
-                return (int)(long)value;
-            return value;
+            }
         }
 
         public override object this[int ordinal]
@@ -68,37 +71,43 @@ namespace System.Data.SqlServerCe
 
         public override bool Read()
         {
-            try
+            using (_connection.Hold())
             {
-                return _inner.Read();
-            }
-            catch (SqliteException e)
-            {
-                throw SqlCeException.From(e);
+                try
+                {
+                    return _inner.Read();
+                }
+                catch (SqliteException e)
+                {
+                    throw SqlCeException.From(e);
+                }
             }
         }
 
         public override void Close()
         {
-            lock (_connection.Readers)
-                _connection.Readers.Remove(this);
-            if (!_inner.IsClosed)
-                _inner.Close();
-            _command.Dispose();
+            using (_connection.Hold())
+            {
+                lock (_connection.Readers)
+                    _connection.Readers.Remove(this);
+                if (!_inner.IsClosed)
+                    _inner.Close();
+                _command.Dispose();
+            }
         }
 
-        public override int Depth { get { return _inner.Depth; } }
-        public override int FieldCount { get { return _inner.FieldCount; } }
-        public override bool HasRows { get { return _inner.HasRows; } }
-        public override bool IsClosed { get { return _inner.IsClosed; } }
-        public override int RecordsAffected { get { return _inner.RecordsAffected; } }
-        public override bool NextResult() { return _inner.NextResult(); }
-        public override string GetName(int ordinal) { return _inner.GetName(ordinal); }
-        public override int GetOrdinal(string name) { return _inner.GetOrdinal(name); }
-        public override string GetDataTypeName(int ordinal) { return _inner.GetDataTypeName(ordinal); }
-        public override Type GetFieldType(int ordinal) { return _inner.GetFieldType(ordinal); }
+        public override int Depth { get { using (_connection.Hold()) return _inner.Depth; } }
+        public override int FieldCount { get { using (_connection.Hold()) return _inner.FieldCount; } }
+        public override bool HasRows { get { using (_connection.Hold()) return _inner.HasRows; } }
+        public override bool IsClosed { get { using (_connection.Hold()) return _inner.IsClosed; } }
+        public override int RecordsAffected { get { using (_connection.Hold()) return _inner.RecordsAffected; } }
+        public override bool NextResult() { using (_connection.Hold()) return _inner.NextResult(); }
+        public override string GetName(int ordinal) { using (_connection.Hold()) return _inner.GetName(ordinal); }
+        public override int GetOrdinal(string name) { using (_connection.Hold()) return _inner.GetOrdinal(name); }
+        public override string GetDataTypeName(int ordinal) { using (_connection.Hold()) return _inner.GetDataTypeName(ordinal); }
+        public override Type GetFieldType(int ordinal) { using (_connection.Hold()) return _inner.GetFieldType(ordinal); }
         public override bool IsDBNull(int ordinal) { return GetValue(ordinal) == DBNull.Value; }
-        public override DataTable GetSchemaTable() { return _inner.GetSchemaTable(); }
+        public override DataTable GetSchemaTable() { using (_connection.Hold()) return _inner.GetSchemaTable(); }
         public override IEnumerator GetEnumerator() { return new DbEnumerator(this); }
         public override bool GetBoolean(int ordinal) { return Convert.ToBoolean(GetValue(ordinal)); }
         public override byte GetByte(int ordinal) { return Convert.ToByte(GetValue(ordinal)); }
@@ -112,7 +121,7 @@ namespace System.Data.SqlServerCe
         public override int GetInt32(int ordinal) { return Convert.ToInt32(GetValue(ordinal)); }
         public override long GetInt64(int ordinal) { return Convert.ToInt64(GetValue(ordinal)); }
         public override string GetString(int ordinal) { return Convert.ToString(GetValue(ordinal)); }
-        public override long GetBytes(int ordinal, long dataOffset, byte[] buffer, int bufferOffset, int length) { return _inner.GetBytes(ordinal, dataOffset, buffer, bufferOffset, length); }
-        public override long GetChars(int ordinal, long dataOffset, char[] buffer, int bufferOffset, int length) { return _inner.GetChars(ordinal, dataOffset, buffer, bufferOffset, length); }
+        public override long GetBytes(int ordinal, long dataOffset, byte[] buffer, int bufferOffset, int length) { using (_connection.Hold()) return _inner.GetBytes(ordinal, dataOffset, buffer, bufferOffset, length); }
+        public override long GetChars(int ordinal, long dataOffset, char[] buffer, int bufferOffset, int length) { using (_connection.Hold()) return _inner.GetChars(ordinal, dataOffset, buffer, bufferOffset, length); }
     }
 }
