@@ -1,6 +1,7 @@
 // Stand-in for Microsoft.WindowsCE.Forms.MessageWindow and Message: a message-only window; the OS side (BroadcastPortChange) delivers WM_DEVICECHANGE for a port arrival or removal.
 using System;
 using System.Collections.Generic;
+using System.Linq;
 using System.Runtime.InteropServices;
 using System.Threading;
 
@@ -33,6 +34,7 @@ namespace Microsoft.WindowsCE.Forms
         private static int s_lastHandle = 0x10000;
 
         private readonly SynchronizationContext _context;
+        private readonly Thread _thread = Thread.CurrentThread;
 
         public MessageWindow()
         {
@@ -54,7 +56,7 @@ namespace Microsoft.WindowsCE.Forms
                 s_windows.Remove(this);
         }
 
-        /// <summary>What the OS does when a serial port comes or goes: WM_DEVICECHANGE to every window,
+        /// <summary>What the OS does when a serial port comes or goes: WM_DEVICECHANGE to every window whose thread still runs,
         /// WParam the event and LParam a DEV_BROADCAST_PORT block (size, type, reserved, then the name in UTF-16).</summary>
         public static void BroadcastPortChange(bool arrived, string portName)
         {
@@ -69,7 +71,7 @@ namespace Microsoft.WindowsCE.Forms
                 MessageWindow[] windows;
                 lock (s_windows)
                     windows = s_windows.ToArray();
-                foreach (MessageWindow w in windows)
+                foreach (MessageWindow w in windows.Where(w => w._thread.IsAlive))
                     w.Deliver(Message.Create(w.Hwnd, WM_DEVICECHANGE, new IntPtr(arrived ? DBT_DEVICEARRIVAL : DBT_DEVICEREMOVECOMPLETE), block));
             }
             finally
