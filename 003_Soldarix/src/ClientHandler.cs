@@ -1069,7 +1069,14 @@ namespace Soldarix
 			SqlCeDataReader __result = cmd.ExecuteReader();
 						while (__result.Read())
 						{
-                            tblSuppliers row = new tblSuppliers { supplier_guid = (Guid)__result["supplier_guid"], client_id = (int)__result["client_id"], acceptance_date = (DateTime)__result["acceptance_date"], supplier_name = __result["supplier_name"] as string, is_method_statement = (bool)__result["is_method_statement"], is_risk_assessment = (bool)__result["is_risk_assessment"], is_manager_reviewed = (bool)__result["is_manager_reviewed"], ServiceMetadata = new OfflineEntityMetadata { IsTombstone = (bool)__result["IsTombstone"], Id = __result["_MetadataID"] as string } };
+                            tblSuppliers row = new tblSuppliers { supplier_guid = (Guid)__result["supplier_guid"], client_id = (int)__result["client_id"], supplier_name = __result["supplier_name"] as string, is_method_statement = (bool)__result["is_method_statement"], is_risk_assessment = (bool)__result["is_risk_assessment"], is_manager_reviewed = (bool)__result["is_manager_reviewed"], ServiceMetadata = new OfflineEntityMetadata { IsTombstone = (bool)__result["IsTombstone"], Id = __result["_MetadataID"] as string } };
+                            try
+                            {
+                                row.acceptance_date = (DateTime)__result["acceptance_date"];
+                            }
+                            catch
+                            {
+                            }
 							changeList.Add(row);
 						}
 					}

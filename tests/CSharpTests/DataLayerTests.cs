@@ -117,6 +117,7 @@ namespace CSharpTests
             var supplier = new tblSuppliers { supplier_guid = Guid.NewGuid(), client_id = 3, supplier_name = "Acme" };
             h.InsertSuppliers(supplier, true);
             Assert.Null(h.GetSupplier(supplier.supplier_guid).acceptance_date);
+            Assert.Null(h.GetChanges(Guid.Empty).OfType<tblSuppliers>().Single().acceptance_date);
             supplier.acceptance_date = new DateTime(2024, 1, 2, 3, 4, 5);
             supplier.is_risk_assessment = true;
             h.UpdateSuppliers(supplier);
