@@ -69,8 +69,8 @@ namespace Soldarix
             cmd.Connection = GetSqlCeConnection();
             cmd.CommandText = INSERT_VERSION;
             cmd.Parameters.Add("@id", System.Data.SqlDbType.Int).Value = obj.id;
-            cmd.Parameters.Add("@no", System.Data.SqlDbType.Float).Value = (object)obj.no;
-            cmd.Parameters.Add("@version_date", System.Data.SqlDbType.DateTime).Value = (object)obj.version_date;
+            cmd.Parameters.Add("@no", System.Data.SqlDbType.Float).Value = (object)obj.no ?? DBNull.Value;
+            cmd.Parameters.Add("@version_date", System.Data.SqlDbType.DateTime).Value = (object)obj.version_date ?? DBNull.Value;
             // Rows written by sync start out clean, so they are not reported back as local
             // changes.
             cmd.Parameters.Add("@IsDirty", System.Data.SqlDbType.Bit).Value = false;
@@ -97,8 +97,8 @@ namespace Soldarix
             cmd.Connection = GetSqlCeConnection();
             cmd.CommandText = UPDATE_VERSION;
             cmd.Parameters.Add("@id", System.Data.SqlDbType.Int).Value = obj.id;
-            cmd.Parameters.Add("@no", System.Data.SqlDbType.Float).Value = (object)obj.no;
-            cmd.Parameters.Add("@version_date", System.Data.SqlDbType.DateTime).Value = (object)obj.version_date;
+            cmd.Parameters.Add("@no", System.Data.SqlDbType.Float).Value = (object)obj.no ?? DBNull.Value;
+            cmd.Parameters.Add("@version_date", System.Data.SqlDbType.DateTime).Value = (object)obj.version_date ?? DBNull.Value;
             if( null == obj.ServiceMetadata.Id){
                 cmd.Parameters.Add("@MetadataId", System.Data.SqlDbType.NVarChar, 250).Value = DBNull.Value;
             }else{
@@ -249,11 +249,11 @@ namespace Soldarix
             cmd.CommandText = GET_ALL_LOCATION;
             var reader = cmd.ExecuteReader();
             while (reader.Read()){
-                // client_id is the only nullable-typed column, but a NULL still fails this direct
-                // cast. The text columns use 'as string', so a NULL in them becomes null instead
+                // client_id is the only nullable-typed column, and a NULL in it becomes null.
+                // The text columns use 'as string', so a NULL in them becomes null instead
                 // of throwing. The columns are listed in the same order as the SELECT only for
                 // readability; they are read by name, not position.
-                tblLocations obj = new tblLocations { location_id = (Int32)reader["location_id"], location_guid = (Guid)reader["location_guid"], client_id = (Nullable<Int32>)reader["client_id"], location_name = (reader["location_name"] as string), gps_latitude = (Decimal)reader["gps_latitude"], gps_longitude = (Decimal)reader["gps_longitude"], gps_perimeter = (Int32)reader["gps_perimeter"], hs_text = (reader["hs_text"] as string), is_current = (Boolean)reader["is_current"], use_BREEAM = (Boolean)reader["use_BREEAM"], ServiceMetadata = new OfflineEntityMetadata { IsTombstone = false, Id = (reader["_MetadataID"] as string) } };
+                tblLocations obj = new tblLocations { location_id = (Int32)reader["location_id"], location_guid = (Guid)reader["location_guid"], client_id = (reader["client_id"] as Nullable<Int32>), location_name = (reader["location_name"] as string), gps_latitude = (Decimal)reader["gps_latitude"], gps_longitude = (Decimal)reader["gps_longitude"], gps_perimeter = (Int32)reader["gps_perimeter"], hs_text = (reader["hs_text"] as string), is_current = (Boolean)reader["is_current"], use_BREEAM = (Boolean)reader["use_BREEAM"], ServiceMetadata = new OfflineEntityMetadata { IsTombstone = false, Id = (reader["_MetadataID"] as string) } };
                 list.Add(obj);
             }
         }
@@ -277,7 +277,7 @@ namespace Soldarix
             // Only the first row is read; location_id is expected to be unique.
             if (reader.Read())
             {
-                obj = new tblLocations { location_id = (Int32)reader["location_id"], location_guid = (Guid)reader["location_guid"], client_id = (Nullable<Int32>)reader["client_id"], location_name = (reader["location_name"] as string), gps_latitude = (Decimal)reader["gps_latitude"], gps_longitude = (Decimal)reader["gps_longitude"], gps_perimeter = (Int32)reader["gps_perimeter"], hs_text = (reader["hs_text"] as string), is_current = (Boolean)reader["is_current"], use_BREEAM = (Boolean)reader["use_BREEAM"], ServiceMetadata = new OfflineEntityMetadata { IsTombstone = false, Id = (reader["_MetadataID"] as string) } };
+                obj = new tblLocations { location_id = (Int32)reader["location_id"], location_guid = (Guid)reader["location_guid"], client_id = (reader["client_id"] as Nullable<Int32>), location_name = (reader["location_name"] as string), gps_latitude = (Decimal)reader["gps_latitude"], gps_longitude = (Decimal)reader["gps_longitude"], gps_perimeter = (Int32)reader["gps_perimeter"], hs_text = (reader["hs_text"] as string), is_current = (Boolean)reader["is_current"], use_BREEAM = (Boolean)reader["use_BREEAM"], ServiceMetadata = new OfflineEntityMetadata { IsTombstone = false, Id = (reader["_MetadataID"] as string) } };
             }
         }
         return obj;
@@ -309,9 +309,9 @@ namespace Soldarix
             cmd.CommandText = INSERT_LOCATION;
             cmd.Parameters.Add("@location_id", System.Data.SqlDbType.Int).Value = obj.location_id;
             cmd.Parameters.Add("@location_guid", System.Data.SqlDbType.UniqueIdentifier).Value = obj.location_guid;
-            // The nullable client_id is assigned as is. A null value is not converted to DBNull
-            // the way hs_text is below.
-            cmd.Parameters.Add("@client_id", System.Data.SqlDbType.Int).Value = obj.client_id;
+            // The nullable client_id is sent as DBNull when it has no value, the way hs_text
+            // is below.
+            cmd.Parameters.Add("@client_id", System.Data.SqlDbType.Int).Value = (object)obj.client_id ?? DBNull.Value;
             cmd.Parameters.AddWithValue("@location_name", obj.location_name);
             cmd.Parameters.Add("@gps_latitude", System.Data.SqlDbType.Decimal).Value = (object)obj.gps_latitude;
             cmd.Parameters.Add("@gps_longitude", System.Data.SqlDbType.Decimal).Value = (object)obj.gps_longitude;
@@ -362,7 +362,7 @@ namespace Soldarix
             cmd.CommandText = UPDATE_LOCATION;
             cmd.Parameters.Add("@location_id", System.Data.SqlDbType.Int).Value = obj.location_id;
             cmd.Parameters.Add("@location_guid", System.Data.SqlDbType.UniqueIdentifier).Value = obj.location_guid;
-            cmd.Parameters.Add("@client_id", System.Data.SqlDbType.Int).Value = obj.client_id;
+            cmd.Parameters.Add("@client_id", System.Data.SqlDbType.Int).Value = (object)obj.client_id ?? DBNull.Value;
             cmd.Parameters.AddWithValue("@location_name", obj.location_name);
             cmd.Parameters.Add("@gps_latitude", System.Data.SqlDbType.Decimal).Value = (object)obj.gps_latitude;
             cmd.Parameters.Add("@gps_longitude", System.Data.SqlDbType.Decimal).Value = (object)obj.gps_longitude;

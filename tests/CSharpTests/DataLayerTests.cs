@@ -105,6 +105,11 @@ namespace CSharpTests
             north.location_name = "North gate";
             h.UpdateLocation(north, true);
             Assert.Equal("North gate", h.GetLocation(1).location_name);
+            tblLocations noClient = Location(3, "West");
+            noClient.client_id = null;
+            h.InsertLocation(noClient);
+            Assert.Null(h.GetLocation(3).client_id);
+            Assert.Null(h.GetAllLocation().Single(l => l.location_id == 3).client_id);
 
             Assert.Equal("Hard hat", h.GetAllPPE().Single().ppe_item);
             Assert.Equal(1, h.GetAllLocationPPE_for_Location(1).Single().location_ppe_id);
