@@ -176,13 +176,13 @@ namespace Soldarix
                         visit_type_id = (int?)rdr["visit_type_id"],
                         device_id = (int)rdr["device_id"],
                         login_date = (DateTime)rdr["login_date"],
-                        logoff_date = (DateTime?)rdr["logoff_date"],
+                        logoff_date = rdr["logoff_date"] as DateTime?,
                         login_gps_longitude = (decimal)rdr["login_gps_longitude"],
                         login_gps_latitude = (decimal)rdr["login_gps_latitude"],
                         login_signature = (byte[])rdr["login_signature"],
                         logoff_gps_longitude = (decimal)rdr["logoff_gps_longitude"],
                         logoff_gps_latitude = (decimal)rdr["logoff_gps_latitude"],
-                        logoff_signature = (byte[])rdr["logoff_signature"],
+                        logoff_signature = rdr["logoff_signature"] as byte[],
                         ServiceMetadata = new Microsoft.Samples.Synchronization.ClientServices.OfflineEntityMetadata()
                         {
                             IsTombstone = false,
@@ -220,13 +220,13 @@ namespace Soldarix
                         visit_type_id = (int?)rdr["visit_type_id"],
                         device_id = (int)rdr["device_id"],
                         login_date = (DateTime)rdr["login_date"],
-                        logoff_date = (DateTime?)rdr["logoff_date"],
+                        logoff_date = rdr["logoff_date"] as DateTime?,
                         login_gps_longitude = (decimal)rdr["login_gps_longitude"],
                         login_gps_latitude = (decimal)rdr["login_gps_latitude"],
                         login_signature = (byte[])rdr["login_signature"],
                         logoff_gps_longitude = (decimal)rdr["logoff_gps_longitude"],
                         logoff_gps_latitude = (decimal)rdr["logoff_gps_latitude"],
-                        logoff_signature = (byte[])rdr["logoff_signature"],
+                        logoff_signature = rdr["logoff_signature"] as byte[],
                         ServiceMetadata = new Microsoft.Samples.Synchronization.ClientServices.OfflineEntityMetadata()
                         {
                             IsTombstone = false,
@@ -457,13 +457,13 @@ namespace Soldarix
                 comm.Parameters.Add("@user_type_id", System.Data.SqlDbType.Int).Value = (Object)custdata.user_type_id;
                 comm.Parameters.Add("@visit_type_id", System.Data.SqlDbType.Int).Value = (Object)custdata.visit_type_id;
                 comm.Parameters.Add("@login_date", System.Data.SqlDbType.DateTime).Value = (Object)custdata.login_date;
-                comm.Parameters.Add("@logoff_date", System.Data.SqlDbType.DateTime).Value = (Object)custdata.logoff_date;
+                comm.Parameters.Add("@logoff_date", System.Data.SqlDbType.DateTime).Value = (Object)custdata.logoff_date ?? System.DBNull.Value;
                 comm.Parameters.Add("@login_gps_longitude", System.Data.SqlDbType.Decimal).Value = (Object)custdata.login_gps_longitude;
                 comm.Parameters.Add("@login_gps_latitude", System.Data.SqlDbType.Decimal).Value = (Object)custdata.login_gps_latitude;
                 comm.Parameters.Add("@logoff_gps_longitude", System.Data.SqlDbType.Decimal).Value = (Object)custdata.logoff_gps_longitude;
                 comm.Parameters.Add("@logoff_gps_latitude", System.Data.SqlDbType.Decimal).Value = (Object)custdata.logoff_gps_latitude;
                 comm.Parameters.Add("@login_signature", System.Data.SqlDbType.Binary).Value = (Object)custdata.login_signature;
-                comm.Parameters.Add("@logoff_signature", System.Data.SqlDbType.Binary).Value = (Object)custdata.logoff_signature;
+                comm.Parameters.Add("@logoff_signature", System.Data.SqlDbType.Binary).Value = (Object)custdata.logoff_signature ?? System.DBNull.Value;
                 comm.Parameters.Add("@IsDirty", System.Data.SqlDbType.Bit).Value = isDirty;
                 // A missing metadata id is written as NULL, replacing any id the row held before.
                 if (null == custdata.ServiceMetadata.Id)

@@ -190,6 +190,8 @@ namespace CSharpTests
             Guid user = Guid.NewGuid();
             tblTimes signIn = Visit(user, 1, DateTime.Now.AddHours(-2));
             h.AddTimes(signIn, true);
+            Assert.Null(h.GetTime(signIn.time_guid).logoff_date);
+            Assert.Null(h.GetAllTimes().Single().logoff_signature);
             tblTimes signOut = Visit(user, 1, DateTime.Now);
             signOut.logoff_date = DateTime.Now;
             signOut.logoff_gps_latitude = 52.25m;
