@@ -16,7 +16,7 @@ static __thread int last_error;
 #define ERROR_FILE_NOT_FOUND 2
 #define ERROR_ALREADY_EXISTS 183
 
-/* SHELLEXECUTEINFO as GALBERA lays it out (GALBERA_Main.7.vb ShellExecuteInfo). */
+/* SHELLEXECUTEINFO as GALBERA lays it out (GALBERA_Main.OptionsAndTypes.vb ShellExecuteInfo). */
 typedef struct {
     uint32_t cbSize, fMask;
     void *hwnd, *lpVerb;
