@@ -125,7 +125,7 @@ Public Class frmHome
         BindLocation()
         UpdateBattery()
         UpdateDateTime()
-        General.AppUserState = 0
+        General.AppUserState = General.ApplicationUserState.Normal
         Me.ResumeLayout()
     End Sub
 
@@ -182,7 +182,7 @@ Public Class frmHome
                 End If
 
                 DeviceManager.setDeviceLocation()
-                General.AppUserState = 0
+                General.AppUserState = General.ApplicationUserState.Normal
 
             End Using
 
@@ -388,11 +388,11 @@ Public Class frmHome
 
         Dim state As String = GetPowerStatus()
 
-        If (state.Equals("on") And General.AppUserState = 0) Or General.isSynchronising Or g_Device.is_update_available = False Then
+        If (state.Equals("on") And General.AppUserState = General.ApplicationUserState.Normal) Or General.isSynchronising Or g_Device.is_update_available = False Then
             Return False
         End If
 
-        If General.AppUserState = 0 Then
+        If General.AppUserState = General.ApplicationUserState.Normal Then
             Return True
         End If
 
@@ -631,13 +631,13 @@ Public Class frmHome
         Dim state As String = GetPowerStatus()
         Dim th As New TimesHandler
 
-        If Boolean.Parse(ConfigurationManager.AppSettings.Item("force_sync")) And General.AppUserState = 0 And Not General.isSynchronising Then
+        If Boolean.Parse(ConfigurationManager.AppSettings.Item("force_sync")) And General.AppUserState = General.ApplicationUserState.Normal And Not General.isSynchronising Then
             ' forced call to the sync function
             Return True
         End If
 
 
-        If state.Equals("on") Or General.AppUserState <> 0 Or General.isSynchronising Then
+        If state.Equals("on") Or General.AppUserState <> General.ApplicationUserState.Normal Or General.isSynchronising Then
             Return False
         End If
 
@@ -897,7 +897,7 @@ Public Class frmHome
             'remove device idle timer
             Me.DeviceIdleResetTimer.Enabled = False
 
-            General.AppUserState = 0
+            General.AppUserState = General.ApplicationUserState.Normal
 
             If Boolean.Parse(ConfigurationManager.AppSettings.Item("force_sync_log")) Then
                 Dim mystr As String = "PPN_UNATTENDEDMODE FALSE- " & GetPowerStatus() & ", IsConnected?: " & ZendaRa.Code.NetworkManager.isConnected
@@ -933,7 +933,7 @@ Public Class frmHome
                 Dim pwrStatus As String = GetPowerStatus()
 
                 'Load fingerprints in the background
-                If (Not pwrStatus.Equals("on") And _reloadFingerprints) Or (General.AppUserState = 5 And _reloadFingerprints) Then
+                If (Not pwrStatus.Equals("on") And _reloadFingerprints) Or (General.AppUserState = General.ApplicationUserState.Sync And _reloadFingerprints) Then
 
                     AddHandler General.evtFingerPrintStatus, AddressOf FingerPrintProgressBar
 
@@ -1285,7 +1285,7 @@ Public Class frmHome
 
         Beep()
 
-        General.AppUserState = 0
+        General.AppUserState = General.ApplicationUserState.Normal
         frmStart.Show()
     End Sub
 
@@ -1324,7 +1324,7 @@ Public Class frmHome
 
     Private Sub btnSyncNow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSyncNow.Click
 
-        General.AppUserState = 5
+        General.AppUserState = General.ApplicationUserState.Sync
         DeviceSyncTimer_Tick(sender, e)
 
     End Sub

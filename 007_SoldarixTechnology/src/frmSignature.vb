@@ -153,7 +153,7 @@ Partial Public Class frmSignature
                 Dim strUID As String = Nothing
                 Dim strFPID As String = Nothing
                 Dim user As New iEngine.User()
-                If Code.Utilities.General.AppUserState = 1 Then
+                If Code.Utilities.General.AppUserState = Code.Utilities.General.ApplicationUserState.NewUser Then
 
                     Dim client2 As New ClientHandler
                     ' All three templates go into one iEngine user created at i = 0. It is
@@ -293,7 +293,7 @@ Partial Public Class frmSignature
                 frmBREEAM.ctlBreaam.ResetForm()
                 frmBREEAMToday.ctrlBreaam.ResetForm()
                 ' Back to 0, so the next back step from this form goes to the welcome screen.
-                Code.Utilities.General.AppUserState = 0
+                Code.Utilities.General.AppUserState = Code.Utilities.General.ApplicationUserState.Normal
 
                 RaiseEvent RegisterStatus(100)
 
@@ -325,7 +325,7 @@ Partial Public Class frmSignature
         ' State 0 returns to the welcome screen. Otherwise the user type picks the previous step.
         ' Type 2 goes to the risk assessment only when it is enabled. A type outside 1 to 5 just
         ' hides this form.
-        If Code.Utilities.General.AppUserState = 0 Then
+        If Code.Utilities.General.AppUserState = Code.Utilities.General.ApplicationUserState.Normal Then
             frmWelcome.Show()
         Else
             Select Case g_User.user_type_id

@@ -15,7 +15,7 @@ CType(37, Microsoft.WindowsMobile.Status.SystemProperty))
         ' Only state 2 restores this screen; any other state leaves the buttons and Next as the
         ' last visit left them.
         Select Case Code.Utilities.General.AppUserState
-            Case 2
+            Case Code.Utilities.General.UserState.HasNoLocationUser
 
                 ' Clears both highlights; the stored user_type_id is kept but is not shown as
                 ' selected.

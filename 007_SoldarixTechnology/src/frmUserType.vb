@@ -15,12 +15,12 @@ Public Class frmUserType
         lblDateTime.Text = OpenNETCF.WindowsCE.DateTimeHelper.LocalTime.ToString("MMM d, HH:mm")
 
         ' AppUserState 2 marks a returning user whose name is already loaded into g_User.
-        If Code.Utilities.General.AppUserState = 2 Then
+        If Code.Utilities.General.AppUserState = Code.Utilities.General.UserState.HasNoLocationUser Then
             lblMessage.Text = "Welcome " & g_User.first_name & " please confirm your role on this site"
         End If
 
         Select Case Code.Utilities.General.AppUserState
-            Case 2
+            Case Code.Utilities.General.UserState.HasNoLocationUser
                 ' The stored type is not highlighted here; Next is shown so the user can confirm
                 ' without picking again.
                 ResetButtons()
@@ -127,7 +127,7 @@ Public Class frmUserType
         lblMessage.Text = "Identify who you are?"
         ' Returning users go back to the start screen; first-time users go back to the first-time
         ' screen.
-        If Code.Utilities.General.AppUserState = 2 Then
+        If Code.Utilities.General.AppUserState = Code.Utilities.General.UserState.HasNoLocationUser Then
             frmStart.Show()
         Else
             frmFirstTime.Show()

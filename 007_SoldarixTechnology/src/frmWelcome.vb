@@ -88,7 +88,7 @@ Public Class frmWelcome
             Me.lblLocation.Text = g_Location.location_name.ToString
 
             'Update form back to original state
-            Utilities.General.AppUserState = 0
+            Utilities.General.AppUserState = Utilities.General.ApplicationUserState.Normal
 
             Dim handler As New ClientHandler
             ' The user is reloaded on every activation, so the greeting and the sign-in or
