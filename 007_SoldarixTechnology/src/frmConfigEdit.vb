@@ -57,7 +57,7 @@ Public Class frmConfigEdit
 
         Catch ex As Exception
             Dim objMessage As New ZendaRa.Message(AppConfig.messagesXmlFile)
-            MessageBox.Show(objMessage.GetMessage("MainMessage", 3), My.Resources.application_name)
+            MessageBox.Show(objMessage.GetMessage("MainMessage", ZendaRa.Message.eMessage.FormError), My.Resources.application_name)
         End Try
 
     End Sub

@@ -183,7 +183,7 @@ Partial Public Class frmFingerRegister
         If ScanningManager.UPEKSensorVersion >= 5 Then
             Return ScanningManager.FingerPrintBMP
         End If
-        Return General._idkit.ConvertRaw2Bmp(ScanningManager.FingerPrint, 256, 360)
+        Return General._idkit.ConvertRaw2Bmp(ScanningManager.FingerPrint, UpekTouchChip.XMAX, UpekTouchChip.YMAX)
     End Function
 
     ''' <summary>

@@ -113,7 +113,7 @@ Public Class frmHS
             imgLogo.Image = New Bitmap(General.AppLogoPathSmlTxt)
         Catch ex As Exception
             Dim msg As New ZendaRa.Message(AppConfig.messagesXmlFile)
-            MessageBox.Show(msg.GetMessage("MainMessage", 3), My.Resources.application_name)
+            MessageBox.Show(msg.GetMessage("MainMessage", ZendaRa.Message.eMessage.FormError), My.Resources.application_name)
         End Try
     End Sub
 

@@ -880,12 +880,12 @@ Public Class frmHome
                 ZendaRa.Code.Helpers.Win32.RasManager.DisconnectFromAllConnection()
             End If
 
-            _upt1Handle = ZendaRa.Code.Helpers.Win32.CoreDLL.SetPowerRequirement("UPT1:", -1, ZendaRa.Code.Helpers.Win32.DevicePowerFlags.POWER_FORCE, IntPtr.Zero, 0)
-            _att1Handle = ZendaRa.Code.Helpers.Win32.CoreDLL.SetPowerRequirement("ATT1:", -1, ZendaRa.Code.Helpers.Win32.DevicePowerFlags.POWER_FORCE, IntPtr.Zero, 0)
-            _wwn0Handle = ZendaRa.Code.Helpers.Win32.CoreDLL.SetPowerRequirement("WWN0:", -1, ZendaRa.Code.Helpers.Win32.DevicePowerFlags.POWER_FORCE, IntPtr.Zero, 0)
-            _dpt0Handle = ZendaRa.Code.Helpers.Win32.CoreDLL.SetPowerRequirement("DPT0:", -1, ZendaRa.Code.Helpers.Win32.DevicePowerFlags.POWER_FORCE, IntPtr.Zero, 0)
-            _wam1Handle = ZendaRa.Code.Helpers.Win32.CoreDLL.SetPowerRequirement("WAM1:", -1, ZendaRa.Code.Helpers.Win32.DevicePowerFlags.POWER_FORCE, IntPtr.Zero, 0)
-            _pwr1Handle = ZendaRa.Code.Helpers.Win32.CoreDLL.SetPowerRequirement("PWR1:", -1, ZendaRa.Code.Helpers.Win32.DevicePowerFlags.POWER_FORCE, IntPtr.Zero, 0)
+            _upt1Handle = ZendaRa.Code.Helpers.Win32.CoreDLL.SetPowerRequirement("UPT1:", ZendaRa.Code.Helpers.Win32.CEDEVICE_POWER_STATE.PwrDeviceUnspecified, ZendaRa.Code.Helpers.Win32.DevicePowerFlags.POWER_FORCE, IntPtr.Zero, 0)
+            _att1Handle = ZendaRa.Code.Helpers.Win32.CoreDLL.SetPowerRequirement("ATT1:", ZendaRa.Code.Helpers.Win32.CEDEVICE_POWER_STATE.PwrDeviceUnspecified, ZendaRa.Code.Helpers.Win32.DevicePowerFlags.POWER_FORCE, IntPtr.Zero, 0)
+            _wwn0Handle = ZendaRa.Code.Helpers.Win32.CoreDLL.SetPowerRequirement("WWN0:", ZendaRa.Code.Helpers.Win32.CEDEVICE_POWER_STATE.PwrDeviceUnspecified, ZendaRa.Code.Helpers.Win32.DevicePowerFlags.POWER_FORCE, IntPtr.Zero, 0)
+            _dpt0Handle = ZendaRa.Code.Helpers.Win32.CoreDLL.SetPowerRequirement("DPT0:", ZendaRa.Code.Helpers.Win32.CEDEVICE_POWER_STATE.PwrDeviceUnspecified, ZendaRa.Code.Helpers.Win32.DevicePowerFlags.POWER_FORCE, IntPtr.Zero, 0)
+            _wam1Handle = ZendaRa.Code.Helpers.Win32.CoreDLL.SetPowerRequirement("WAM1:", ZendaRa.Code.Helpers.Win32.CEDEVICE_POWER_STATE.PwrDeviceUnspecified, ZendaRa.Code.Helpers.Win32.DevicePowerFlags.POWER_FORCE, IntPtr.Zero, 0)
+            _pwr1Handle = ZendaRa.Code.Helpers.Win32.CoreDLL.SetPowerRequirement("PWR1:", ZendaRa.Code.Helpers.Win32.CEDEVICE_POWER_STATE.PwrDeviceUnspecified, ZendaRa.Code.Helpers.Win32.DevicePowerFlags.POWER_FORCE, IntPtr.Zero, 0)
 
             ZendaRa.Code.Helpers.Win32.CoreDLL.ReleasePowerRequirement(_upt1Handle)
             ZendaRa.Code.Helpers.Win32.CoreDLL.ReleasePowerRequirement(_att1Handle)

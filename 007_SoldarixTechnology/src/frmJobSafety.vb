@@ -132,7 +132,7 @@ Public Class frmJobSafety
             End If
 
         Catch ex As Exception
-            MessageBox.Show(ex.ToString & messages.GetMessage("MainMessage", 3), My.Resources.application_name)
+            MessageBox.Show(ex.ToString & messages.GetMessage("MainMessage", ZendaRa.Message.eMessage.FormError), My.Resources.application_name)
         Finally
             ' Runs on every Exit Sub path and after errors, so the wait cursor is always
             ' cleared.

@@ -327,7 +327,7 @@ Partial Public Class frmStart
                     Case Is <= 5
                         ' Older sensors deliver a raw buffer, which is converted here and shown,
                         ' since they have no file callback.
-                        myb = Utilities.General._idkit.ConvertRaw2Bmp(ScanningManager.FingerPrint, 256, 360)
+                        myb = Utilities.General._idkit.ConvertRaw2Bmp(ScanningManager.FingerPrint, UpekTouchChip.XMAX, UpekTouchChip.YMAX)
                         DisplayFingerPrintImage(myb)
                         Application.DoEvents()
                 End Select

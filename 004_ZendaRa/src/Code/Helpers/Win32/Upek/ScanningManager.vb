@@ -84,7 +84,7 @@ Namespace Code.Helpers.Win32.Upek
             FingerPrint = GreyLevels(print)
 
             If FingerQuality > Quality Then
-                Return 0
+                Return UPEKStatusFlag.STERR_OK
             End If
             Return UPEKStatusFlag.STERR_FAINT_FINGER
         End Function
