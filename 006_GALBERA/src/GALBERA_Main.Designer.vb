@@ -20,7 +20,7 @@ Partial Public Class GALBERA_Main
         msKMLSatteliteInformation = ""
         moDraggingStart = Nothing
         moLargeMapBitmap = Nothing
-        mnZoomIndex = 4
+        mnZoomIndex = kMaxZoomIndex
         mbolIsExporting = False
         mbolHaveSetWAAS = False
         moUpdateSat = Nothing

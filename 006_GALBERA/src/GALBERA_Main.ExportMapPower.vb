@@ -474,8 +474,8 @@ Partial Public Class GALBERA_Main
 
         ' A quarter of the extra size, so the five zoom indexes 0 to 4 step evenly from the whole
         ' map down to one map pixel per box pixel.
-        mdZoomDeltaX = (oLargeMap.Width - PictureBox1.Width) / 4
-        mdZoomDeltaY = (oLargeMap.Height - PictureBox1.Height) / 4
+        mdZoomDeltaX = (oLargeMap.Width - PictureBox1.Width) / kMaxZoomIndex
+        mdZoomDeltaY = (oLargeMap.Height - PictureBox1.Height) / kMaxZoomIndex
 
         ResetOffsets(oLargeMap)
         moLargeMapBitmap = oLargeMap
@@ -512,11 +512,11 @@ Partial Public Class GALBERA_Main
         ' Both offsets are clamped so the source rectangle stays inside the large bitmap. With W -
         ' P = 4 * delta, the upper limit works out to delta * mnZoomIndex, which is exactly the
         ' bitmap size minus the source size.
-        Dim nCheck As Integer = CInt((moLargeMapBitmap.Width - mdZoomDeltaX * (4 - mnZoomIndex) - PictureBox1.Width))
+        Dim nCheck As Integer = CInt((moLargeMapBitmap.Width - mdZoomDeltaX * (kMaxZoomIndex - mnZoomIndex) - PictureBox1.Width))
         If mnOffsetX > nCheck Then mnOffsetX = nCheck
 
         If mnOffsetY < 0 Then mnOffsetY = 0
-        nCheck = CInt((moLargeMapBitmap.Height - mdZoomDeltaY * (4 - mnZoomIndex) - PictureBox1.Height))
+        nCheck = CInt((moLargeMapBitmap.Height - mdZoomDeltaY * (kMaxZoomIndex - mnZoomIndex) - PictureBox1.Height))
         If mnOffsetY > nCheck Then mnOffsetY = nCheck
 
         ' Created once at box size and redrawn in place on every call.
@@ -537,15 +537,15 @@ Partial Public Class GALBERA_Main
         mbolIsDragging = False
         ' Centres the view. In the 640/240 example at index 2 the offset is 100, half of the
         ' allowed 200.
-        mnOffsetX = (i_oLargeBitmap.Width - mdZoomDeltaX * (4 - mnZoomIndex) - PictureBox1.Width) / 2
-        mnOffsetY = (i_oLargeBitmap.Height - mdZoomDeltaY * (4 - mnZoomIndex) - PictureBox1.Height) / 2
+        mnOffsetX = (i_oLargeBitmap.Width - mdZoomDeltaX * (kMaxZoomIndex - mnZoomIndex) - PictureBox1.Width) / 2
+        mnOffsetY = (i_oLargeBitmap.Height - mdZoomDeltaY * (kMaxZoomIndex - mnZoomIndex) - PictureBox1.Height) / 2
     End Sub
     Private Sub ResetOffsets()
         ResetOffsets(moLargeMapBitmap)
     End Sub
     Private Sub ZoomIn()
         mnZoomIndex += 1
-        If mnZoomIndex > 4 Then mnZoomIndex = 4
+        If mnZoomIndex > kMaxZoomIndex Then mnZoomIndex = kMaxZoomIndex
         ResetOffsets()
         DrawMapImage()
     End Sub
