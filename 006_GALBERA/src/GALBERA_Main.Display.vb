@@ -618,7 +618,7 @@ Partial Public Class GALBERA_Main
         ' "1.50".
         dDuration = (Now.Subtract(mdLastStateChangeTime).TotalMinutes)
 
-        sDuraction = CStr(dDuration.ToString("0.00"))
+        sDuraction = dDuration.ToString("0.00")
 
         AddDebug("State Change " + i_sMessage)
         AddDebug("Time Since Last Change " + sDuraction + " minutes")
@@ -792,7 +792,7 @@ Partial Public Class GALBERA_Main
 
         ' This leaves a 10 px margin on each side. For a 220 x 200 box, nRad is (200 - 20) / 2 =
         ' 90.
-        Dim nRad As Double = CInt(Min(picSats.Height, picSats.Width) - 20) / 2
+        Dim nRad As Double = (Min(picSats.Height, picSats.Width) - 20) / 2
 
         ' The angles are elevations, and cos(angle) times nRad gives each ring's radius: the
         ' horizon at full radius, the zenith as a point, 60 degrees at half radius and 30 degrees
@@ -802,7 +802,7 @@ Partial Public Class GALBERA_Main
 
         For Each nAngle In daAngle
 
-            nDia = CDbl(Cos(nAngle)) * nRad
+            nDia = Cos(nAngle) * nRad
 
             ogrSat.DrawEllipse( _
                                 oPen, _
@@ -823,7 +823,7 @@ Partial Public Class GALBERA_Main
 
             ' Higher elevation means nearer the centre. A satellite at 60 degrees elevation with
             ' nRad 100 is plotted 50 px from the centre.
-            nDia = CDbl(Cos(oSat.Elevation * PI / 180)) * nRad
+            nDia = Cos(oSat.Elevation * PI / 180) * nRad
 
             ' Azimuth runs clockwise from the top of the picture. Azimuth 90 with elevation 0
             ' lands nRad pixels right of centre, and azimuth 0 lands straight above it, since
