@@ -800,8 +800,7 @@ Public Class frmHome
             PowerManagement.ResetSystemIdleTimer()
 
             If Boolean.Parse(ConfigurationManager.AppSettings.Item("force_sync_log")) Then
-                Dim mystr As String = "PPN_UNATTENDEDMODE TRUE - " & GetPowerStatus() & ", IsConnected?: " & ZendaRa.Code.NetworkManager.isConnected
-                SoldarixException.WriteSyncFrequencyFile(mystr)
+                SoldarixException.WriteSyncFrequencyFile("PPN_UNATTENDEDMODE TRUE - " & GetPowerStatus() & ", IsConnected?: " & ZendaRa.Code.NetworkManager.isConnected)
             End If
 
             DeviceIdleResetTimer.Enabled = True
@@ -900,8 +899,7 @@ Public Class frmHome
             General.AppUserState = General.ApplicationUserState.Normal
 
             If Boolean.Parse(ConfigurationManager.AppSettings.Item("force_sync_log")) Then
-                Dim mystr As String = "PPN_UNATTENDEDMODE FALSE- " & GetPowerStatus() & ", IsConnected?: " & ZendaRa.Code.NetworkManager.isConnected
-                SoldarixException.WriteSyncFrequencyFile(mystr)
+                SoldarixException.WriteSyncFrequencyFile("PPN_UNATTENDEDMODE FALSE- " & GetPowerStatus() & ", IsConnected?: " & ZendaRa.Code.NetworkManager.isConnected)
             End If
 
             DeviceUtilities.PowerPolicyNotify(ZendaRa.Code.Helpers.Win32.PPN_Message.PPN_UNATTENDEDMODE, CShort(0))
@@ -1110,8 +1108,7 @@ Public Class frmHome
         PowerManagement.ResetSystemIdleTimer()
 
         If Boolean.Parse(ConfigurationManager.AppSettings.Item("force_sync_log")) Then
-            Dim syncinfo As String = "SystemIdleTimerReset - " & GetPowerStatus() & ", Sync?: " & General.isSynchronising.ToString & ", IsConnected?: " & ZendaRa.Code.NetworkManager.isConnected
-            SoldarixException.WriteSyncFrequencyFile(syncinfo)
+            SoldarixException.WriteSyncFrequencyFile("SystemIdleTimerReset - " & GetPowerStatus() & ", Sync?: " & General.isSynchronising.ToString & ", IsConnected?: " & ZendaRa.Code.NetworkManager.isConnected)
         End If
 
     End Sub

@@ -57,15 +57,13 @@ Partial Public Class frmStart
             ' Boolean.Parse throws when the setting is missing or not "True"/"False". That
             ' exception is wrapped and rethrown, so load fails.
             If Boolean.Parse(ConfigurationManager.AppSettings("force_sync_log")) Then
-                Dim s As String = "Page_Load - Initialiasing ScanningManager.powerUPEKSensor()"
-                SoldarixException.WriteSyncFrequencyFile(s)
+                SoldarixException.WriteSyncFrequencyFile("Page_Load - Initialiasing ScanningManager.powerUPEKSensor()")
             End If
 
             ' The sensor is powered before the version is read and the reader is opened.
             Dim Reply As Boolean = ScanningManager.powerUPEKSensor()
             If Boolean.Parse(ConfigurationManager.AppSettings("force_sync_log")) Then
-                Dim s As String = "Page_Load - ScanningManager.powerUPEKSensor() = " & Reply.ToString()
-                SoldarixException.WriteSyncFrequencyFile(s)
+                SoldarixException.WriteSyncFrequencyFile("Page_Load - ScanningManager.powerUPEKSensor() = " & Reply.ToString())
             End If
 
             dcn = New DeviceChangeNotification()
@@ -75,8 +73,7 @@ Partial Public Class frmStart
             ' before any of them run.
             ScanningManager.UPEKSensorVersion = CInt(ScanningManager.GetUPEKSensorVersion())
             If Boolean.Parse(ConfigurationManager.AppSettings("force_sync_log")) Then
-                Dim s As String = "Page_Load - ScanningManager.UPEKSensorVersion = " & ScanningManager.UPEKSensorVersion.ToString
-                SoldarixException.WriteSyncFrequencyFile(s)
+                SoldarixException.WriteSyncFrequencyFile("Page_Load - ScanningManager.UPEKSensorVersion = " & ScanningManager.UPEKSensorVersion.ToString)
             End If
 
             Select Case ScanningManager.UPEKSensorVersion
@@ -84,8 +81,7 @@ Partial Public Class frmStart
 
                     Try
                         If Boolean.Parse(ConfigurationManager.AppSettings("force_sync_log")) Then
-                            Dim s As String = "Page_Load - ScanningManager.UpekReader.RegisterFingerPrintAvailableEvent"
-                            SoldarixException.WriteSyncFrequencyFile(s)
+                            SoldarixException.WriteSyncFrequencyFile("Page_Load - ScanningManager.UpekReader.RegisterFingerPrintAvailableEvent")
                         End If
                         ' ReceivedFingerprint loads the bitmap from this same file.
                         ScanningManager.UpekReader.FileName = Utilities.General.AppPath & "/Library/Images/FingerPrint.bmp"
@@ -96,13 +92,11 @@ Partial Public Class frmStart
                         ' already opened reader is not opened twice.
                         If ScanningManager.IsOpened = False Then
                             If Boolean.Parse(ConfigurationManager.AppSettings("force_sync_log")) Then
-                                Dim s As String = "Page_Load - Trying to ScanningManager.UpekReader.OpenReader()"
-                                SoldarixException.WriteSyncFrequencyFile(s)
+                                SoldarixException.WriteSyncFrequencyFile("Page_Load - Trying to ScanningManager.UpekReader.OpenReader()")
                             End If
                             err = ScanningManager.UpekReader.OpenReader()
                             If Boolean.Parse(ConfigurationManager.AppSettings("force_sync_log")) Then
-                                Dim s As String = "Page_Load - ScanningManager.UpekReader.OpenReader() = " & err.ToString()
-                                SoldarixException.WriteSyncFrequencyFile(s)
+                                SoldarixException.WriteSyncFrequencyFile("Page_Load - ScanningManager.UpekReader.OpenReader() = " & err.ToString())
                             End If
                             ' On a failed open the reader is closed again, leaving IsOpened False
                             ' so Activated can retry.
@@ -111,13 +105,11 @@ Partial Public Class frmStart
                             Else
                                 ScanningManager.IsOpened = False
                                 If Boolean.Parse(ConfigurationManager.AppSettings("force_sync_log")) Then
-                                    Dim s As String = "Page_Load - Trying to ScanningManager.UpekReader.CloseReader()"
-                                    SoldarixException.WriteSyncFrequencyFile(s)
+                                    SoldarixException.WriteSyncFrequencyFile("Page_Load - Trying to ScanningManager.UpekReader.CloseReader()")
                                 End If
                                 err = ScanningManager.UpekReader.CloseReader()
                                 If Boolean.Parse(ConfigurationManager.AppSettings("force_sync_log")) Then
-                                    Dim s As String = "Page_Load - ScanningManager.UpekReader.CloseReader() = " & err.ToString()
-                                    SoldarixException.WriteSyncFrequencyFile(s)
+                                    SoldarixException.WriteSyncFrequencyFile("Page_Load - ScanningManager.UpekReader.CloseReader() = " & err.ToString())
                                 End If
                             End If
                         End If
@@ -131,8 +123,7 @@ Partial Public Class frmStart
 
                 Case Is <= 5
                     If Boolean.Parse(ConfigurationManager.AppSettings("force_sync_log")) Then
-                        Dim s As String = "Page_Load - InitSensor Old Sensor"
-                        SoldarixException.WriteSyncFrequencyFile(s)
+                        SoldarixException.WriteSyncFrequencyFile("Page_Load - InitSensor Old Sensor")
                     End If
 
                     InitSensor()
@@ -233,14 +224,12 @@ Partial Public Class frmStart
             Select Case ScanningManager.UPEKSensorVersion
                 Case Is >= 5
                     If Boolean.Parse(ConfigurationManager.AppSettings("force_sync_log")) Then
-                        Dim s As String = "Page_Deactivate -  ScanningManager.UpekReader.UnRegisterFingerPrintAvailableEvent() "
-                        SoldarixException.WriteSyncFrequencyFile(s)
+                        SoldarixException.WriteSyncFrequencyFile("Page_Deactivate -  ScanningManager.UpekReader.UnRegisterFingerPrintAvailableEvent() ")
                     End If
                     ScanningManager.UpekReader.UnRegisterFingerPrintAvailableEvent()
 
                     If Boolean.Parse(ConfigurationManager.AppSettings("force_sync_log")) Then
-                        Dim s As String = "Page_Deactivate -  ScanningManager.UpekReader.UnRegisterFingerPrintAvailableMemoryEvent() "
-                        SoldarixException.WriteSyncFrequencyFile(s)
+                        SoldarixException.WriteSyncFrequencyFile("Page_Deactivate -  ScanningManager.UpekReader.UnRegisterFingerPrintAvailableMemoryEvent() ")
                     End If
                     ScanningManager.UpekReader.UnRegisterFingerPrintAvailableMemoryEvent()
 
