@@ -410,7 +410,7 @@ namespace Soldarix
                 }
                 else    //no time found
                 {
-                    comm.Parameters.AddWithValue("@time_guid", (Guid)custdata.time_guid);
+                    comm.Parameters.AddWithValue("@time_guid", custdata.time_guid);
                     //insert
                     comm.CommandText = @"INSERT INTO [tblTimes] (
                                        [time_guid],[location_id],[supplier_guid],[user_guid],[user_type_id],[visit_type_id],[device_id]
@@ -449,7 +449,7 @@ namespace Soldarix
             {
                 comm.Connection = GetSqlCeConnection();
                 comm.CommandText = UPDATE_TIMES;
-                comm.Parameters.AddWithValue("@time_guid", (Guid)custdata.time_guid);
+                comm.Parameters.AddWithValue("@time_guid", custdata.time_guid);
                 comm.Parameters.Add("@location_id", System.Data.SqlDbType.Int).Value = (Object)custdata.location_id;
                 comm.Parameters.Add("@device_id", System.Data.SqlDbType.Int).Value = (Object)custdata.device_id;
                 comm.Parameters.Add("@supplier_guid", System.Data.SqlDbType.UniqueIdentifier).Value = (Object)custdata.supplier_guid;
