@@ -43,7 +43,7 @@ Public Class frmAdmin
         RemoveHandler _statetime.Changed, AddressOf Time_Changed
     End Sub
 
-    Private Sub frmConfig_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmAdmin_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         imgLogo.Image = New Bitmap(AppLogoPathLrg)
         imgNext.Image = New Bitmap(AppBtnNextPath)

@@ -19,7 +19,7 @@ Public Class frmConfigAdd
 
   Private Sub frmConfigAdd_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
   End Sub
-  Private Sub frmStart_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+  Private Sub frmConfigAdd_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
 
   End Sub
   Private Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load

@@ -21,7 +21,7 @@ Public Class frmConfigEdit
         Call BindDetails()
     End Sub
 
-    Private Sub frmStart_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles Me.Closing
+    Private Sub frmConfigEdit_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles Me.Closing
 
     End Sub
 

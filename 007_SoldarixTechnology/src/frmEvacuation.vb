@@ -30,7 +30,7 @@ Public Class frmEvacuation
     Private Sub frmEvacuation_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         imgLogo.Image = New Bitmap(General.AppLogoPathLrg)
         imgNext.Image = New Bitmap(General.AppBtnNextPath)
-        BindUserTypeData()
+        BindEvacuationTypeData()
     End Sub
 
     Private Sub Time_Changed(ByVal sender As Object, ByVal args As ChangeEventArgs) Handles _statetime.Changed
@@ -56,7 +56,7 @@ Public Class frmEvacuation
         Win32.Upek.ScanningManager.isShutDown = False
     End Sub
 
-    Private Sub BindUserTypeData()
+    Private Sub BindEvacuationTypeData()
         Dim obj As New LookupHandler
         ddlEvacType.DataSource = obj.GetAllEvacuationType
         ddlEvacType.DisplayMember = "evac_type_name"

@@ -20,7 +20,7 @@ Public Class frmEvacuationSignature
     ''' Runs each time the form comes forward, so a returning user always starts with a blank pad
     ''' and a hidden Finish.
     ''' </summary>
-    Private Sub frmSignature_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub frmEvacuationSignature_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
 
         imgSignature.BackgroundImage = New Bitmap(General.AppBgSignHerePath)
         imgSignature.Clear()

@@ -14,7 +14,7 @@ Public Class frmUserMobile
 
     Dim m_ShiftPressed As Boolean = False
 
-    Private Sub frmUserName_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmUserMobile_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
 
         ' Shows the time as, for example, "Mar 5, 09:45".
         lblDateTime.Text = DateTimeHelper.LocalTime.ToString("MMM d, HH:mm")
@@ -58,7 +58,7 @@ Public Class frmUserMobile
 
     End Sub
 
-    Private Sub frmUserName_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
+    Private Sub frmUserMobile_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         'Hide CustomKeyboard if deactivate frmUserName
         Me.CustomKeyboard1.HideSipKeyboard(Me)
     End Sub
@@ -151,12 +151,12 @@ Public Class frmUserMobile
 
     End Sub
 
-    Private Sub txtFirstName_KeyUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMobileNumber.KeyUp
+    Private Sub txtMobileNumber_KeyUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMobileNumber.KeyUp
         Dim pos As Integer = txtMobileNumber.SelectionStart
         txtMobileNumber.SelectionStart = pos
     End Sub
 
-    Private Sub txtFirstName_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMobileNumber.TextChanged
+    Private Sub txtMobileNumber_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMobileNumber.TextChanged
         ' Next first appears on any text change and is hidden again only by ResetForm.
         imgNext.Visible = True
     End Sub
