@@ -109,11 +109,10 @@ Public Class RegistryManager
 
     ''' <summary>
     ''' Shows at most 10 subkey names, then at most 10 value names, each in its own message box.
-    ''' subKeyNames holds the value names.
     ''' </summary>
     Public Shared Sub PrintKeys(ByVal rkey As RegistryKey)
         Dim s As String
-        Dim subKeyNames As String() = rkey.GetValueNames()
+        Dim valueNames As String() = rkey.GetValueNames()
         Dim subkeys As String() = rkey.GetSubKeyNames()
 
         Dim maxPrintNum As Integer
@@ -129,7 +128,7 @@ Public Class RegistryManager
         ' Print value names
         maxPrintNum = 0
         MsgBox("Value Names of " & rkey.Name)
-        For Each s In subKeyNames
+        For Each s In valueNames
             MsgBox(s)
             maxPrintNum += 1
             If maxPrintNum >= 10 Then Exit For

@@ -140,9 +140,9 @@ Public Class SoldarixException
         'Check if it exists.
         If IO.File.Exists(path) Then
             'If it exists check if the date on the file is older than 36 hours, if it is then delete it
-            Dim fileCreationDateTime As DateTime = IO.File.GetCreationTime(path).AddHours(36)
+            Dim deleteAfter As DateTime = IO.File.GetCreationTime(path).AddHours(36)
 
-            If fileCreationDateTime <= Now Then
+            If deleteAfter <= Now Then
                 'Delete the old file 
                 IO.File.Delete(path)
             End If

@@ -272,12 +272,12 @@ Public Class General
     ''' The Using block disposes the web service proxy whether or not the call succeeds.
     ''' </summary>
     Public Shared Function IsInternetConnection() As Boolean
-        Using timeout As New ServerTime.ServerTime()
+        Using timeService As New ServerTime.ServerTime()
             Dim result As Boolean = False
             Try
                 Dim sTime As String
-                timeout.Url = ConfigurationManager.AppSettings("WebServiceURL")
-                sTime = timeout.GetTime()
+                timeService.Url = ConfigurationManager.AppSettings("WebServiceURL")
+                sTime = timeService.GetTime()
 
                 ' The reply only counts when it contains the device's current year as text. Any
                 ' exception, including a bad URL setting, gives False.
