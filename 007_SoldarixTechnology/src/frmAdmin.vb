@@ -138,7 +138,7 @@ Public Class frmAdmin
 
         ' frmHome is shown only in user state 3. In every other state it is just brought forward
         ' before this form hides.
-        If General.AppUserState = 3 Then
+        If General.AppUserState = General.ApplicationUserState.Config Then
             frmHome.Show()
         End If
         frmHome.BringToFront()

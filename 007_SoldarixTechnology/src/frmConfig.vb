@@ -104,7 +104,7 @@ Public Class frmConfig
 
     Private Sub imgNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imgNext.Click
         ' frmHome is shown only in user state 3; otherwise it is only brought forward and rebound.
-        If (General.AppUserState = 3) Then
+        If (General.AppUserState = General.ApplicationUserState.Config) Then
             frmHome.Show()
         End If
         frmHome.BringToFront()
