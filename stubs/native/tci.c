@@ -138,11 +138,11 @@ int STSetWindow(int x0, int y0, int x, int y, int dx, int dy)
     return STERR_OK;
 }
 
-int STGrab(uint8_t *buf, unsigned long long size) { return grab(buf, size, 1); }
-int STGrabBestSett(uint8_t *buf, unsigned long long size) { return grab(buf, size, 1); }
-int STGrabMosaic(uint8_t *buf, unsigned long long size) { return grab(buf, size, 1); }
-int STGrabNFD(uint8_t *buf, unsigned long long size) { return grab(buf, size, 0); }
-int STGrabBestSettNFD(uint8_t *buf, unsigned long long size) { return grab(buf, size, 0); }
+int STGrab(uint8_t *buf, uint32_t size) { return grab(buf, size, 1); }
+int STGrabBestSett(uint8_t *buf, uint32_t size) { return grab(buf, size, 1); }
+int STGrabMosaic(uint8_t *buf, uint32_t size) { return grab(buf, size, 1); }
+int STGrabNFD(uint8_t *buf, uint32_t size) { return grab(buf, size, 0); }
+int STGrabBestSettNFD(uint8_t *buf, uint32_t size) { return grab(buf, size, 0); }
 
 int STInitSensorPar(int set)
 {
@@ -151,7 +151,7 @@ int STInitSensorPar(int set)
     return STERR_OK;
 }
 
-int STGrabSelSett(uint8_t *buf, unsigned long long size, int set)
+int STGrabSelSett(uint8_t *buf, uint32_t size, int set)
 {
     int rc = STInitSensorPar(set);
     return rc == STERR_OK ? grab(buf, size, 1) : rc;
@@ -162,7 +162,7 @@ int STGetCurrentSetting(void) { return setting; }
 int STGetTotalSettings(void) { return TOTAL_SETTINGS; }
 
 /* The share (0-100) of 8x8 blocks whose grey levels spread enough to show ridges. */
-int STImageQuality(const uint8_t *buf, unsigned long long size)
+int STImageQuality(const uint8_t *buf, uint32_t size)
 {
     if (!buf || size < (unsigned long long)winW * winH) return STERR_BUFFER_TOO_SMALL;
     int blocks = 0, covered = 0;
@@ -177,7 +177,7 @@ int STImageQuality(const uint8_t *buf, unsigned long long size)
 }
 
 /* The same image twice is a print left on the sensor. */
-int STCheckLatent(const uint8_t *buf, unsigned long long size)
+int STCheckLatent(const uint8_t *buf, uint32_t size)
 {
     if (!buf || size < (unsigned long long)winW * winH) return STERR_BUFFER_TOO_SMALL;
     return fnv(buf, (size_t)winW * winH) == lastGrab && lastGrab ? STERR_LATENT_FINGERPRINT : STERR_OK;
@@ -208,7 +208,7 @@ int STQueryDevice(uint32_t *level)
     return STERR_OK;
 }
 
-int STGetEntropy(void **entropy, int size) { (void)entropy; (void)size; return STERR_NOT_SUPPORTED; }
+int STGetEntropy(void **entropy, int *size) { (void)entropy; (void)size; return STERR_NOT_SUPPORTED; }
 
 int STGetChipState(void) { return chipState; }
 

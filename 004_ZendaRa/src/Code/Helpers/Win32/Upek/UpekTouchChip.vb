@@ -56,28 +56,28 @@ Public NotInheritable Class UpekTouchChip
 
     ''' <summary>
     ''' Byte arrays are passed as a pointer to their first element, so the caller must allocate
-    ''' ImgBuf before the call. VB ULong is 64 bits wide, so BufSize goes over as a 64-bit value.
+    ''' ImgBuf before the call. VB UInteger is 32 bits wide, so BufSize goes over as a 32-bit value.
     ''' The same applies to the other grab and check functions below.
     ''' </summary>
-    <DllImport("tci.dll")> Public Shared Function STGrab(ByVal ImgBuf As Byte(), ByVal BufSize As ULong) As Integer
+    <DllImport("tci.dll")> Public Shared Function STGrab(ByVal ImgBuf As Byte(), ByVal BufSize As UInteger) As Integer
     End Function
 
-    <DllImport("tci.dll")> Public Shared Function STGrabBestSett(ByVal ImgBuf As Byte(), ByVal BufSize As ULong) As Integer
+    <DllImport("tci.dll")> Public Shared Function STGrabBestSett(ByVal ImgBuf As Byte(), ByVal BufSize As UInteger) As Integer
     End Function
 
-    <DllImport("tci.dll")> Public Shared Function STGrabSelSett(ByVal ImgBuf As Byte(), ByVal BufSize As ULong, ByVal SelSet As Integer) As Integer
+    <DllImport("tci.dll")> Public Shared Function STGrabSelSett(ByVal ImgBuf As Byte(), ByVal BufSize As UInteger, ByVal SelSet As Integer) As Integer
     End Function
 
-    <DllImport("tci.dll")> Public Shared Function STGrabMosaic(ByVal ImgBuf As Byte(), ByVal BufSize As ULong) As Integer
+    <DllImport("tci.dll")> Public Shared Function STGrabMosaic(ByVal ImgBuf As Byte(), ByVal BufSize As UInteger) As Integer
     End Function
 
-    <DllImport("tci.dll")> Public Shared Function STImageQuality(ByVal ImgBuf As Byte(), ByVal BufSize As ULong) As Integer
+    <DllImport("tci.dll")> Public Shared Function STImageQuality(ByVal ImgBuf As Byte(), ByVal BufSize As UInteger) As Integer
     End Function
 
-    <DllImport("tci.dll")> Public Shared Function STGrabNFD(ByVal ImgBuf As Byte(), ByVal BufSize As ULong) As Integer
+    <DllImport("tci.dll")> Public Shared Function STGrabNFD(ByVal ImgBuf As Byte(), ByVal BufSize As UInteger) As Integer
     End Function
 
-    <DllImport("tci.dll")> Public Shared Function STGrabBestSettNFD(ByVal ImgBuf As Byte(), ByVal BufSize As ULong) As Integer
+    <DllImport("tci.dll")> Public Shared Function STGrabBestSettNFD(ByVal ImgBuf As Byte(), ByVal BufSize As UInteger) As Integer
     End Function
 
     <DllImport("tci.dll")> Public Shared Function STInitSensorPar(ByVal SelSet As Integer) As Integer
@@ -86,7 +86,7 @@ Public NotInheritable Class UpekTouchChip
     <DllImport("tci.dll")> Public Shared Function STGetBestSett() As Integer
     End Function
 
-    <DllImport("tci.dll")> Public Shared Function STCheckLatent(ByVal ImgBuf As Byte(), ByVal BufSize As ULong) As Integer
+    <DllImport("tci.dll")> Public Shared Function STCheckLatent(ByVal ImgBuf As Byte(), ByVal BufSize As UInteger) As Integer
     End Function
 
     <DllImport("tci.dll")> Public Shared Function STAuthentify(ByVal AlgoId As Byte(), ByVal PassPhrase As Byte()) As Integer
@@ -113,7 +113,7 @@ Public NotInheritable Class UpekTouchChip
     <DllImport("tci.dll")> Public Shared Function STGetTotalSettings() As Integer
     End Function
 
-    <DllImport("tci.dll")> Public Shared Function STGetEntropy(ByVal apEntropy() As IntPtr, <[In](), Out()> ByVal apnSize As Integer) As Integer
+    <DllImport("tci.dll")> Public Shared Function STGetEntropy(ByVal apEntropy() As IntPtr, <[In](), Out()> ByRef apnSize As Integer) As Integer
     End Function
 
     <DllImport("tci.dll")> Public Shared Function STGetChipState() As Integer
