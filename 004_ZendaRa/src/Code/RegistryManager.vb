@@ -18,12 +18,11 @@ Public Class RegistryManager
     Public Shared Sub setTheme(ByVal location As String)
         Dim key As String = "Software\Microsoft\Today"
         Dim myTempKey As RegistryKey = Registry.CurrentUser
-        ' The key is opened writable. If it is missing, it is created and then reopened writable,
-        ' because the key returned by CreateSubKey is not kept.
+        ' The key is opened writable. If it is missing, it is created and the writable key
+        ' returned by CreateSubKey is used.
         Dim myKey As RegistryKey = myTempKey.OpenSubKey(key, True)
         If myKey Is Nothing Then
-            myTempKey.CreateSubKey(key)
-            myKey = myTempKey.OpenSubKey(key, True)
+            myKey = myTempKey.CreateSubKey(key)
         End If
 
         myKey.SetValue("Skin", location)
@@ -53,8 +52,7 @@ Public Class RegistryManager
         Dim myTempKey As RegistryKey = Registry.LocalMachine
         Dim myKey As RegistryKey = myTempKey.OpenSubKey(key, True)
         If myKey Is Nothing Then
-            myTempKey.CreateSubKey(key)
-            myKey = myTempKey.OpenSubKey(key, True)
+            myKey = myTempKey.CreateSubKey(key)
         End If
 
         ' BaseHue is stored as the string form of the integer.
@@ -79,8 +77,9 @@ Public Class RegistryManager
             Return Nothing
         End If
 
+        Dim myKey As RegistryKey = Nothing
         Try
-            Dim myKey As RegistryKey = _RegKey.OpenSubKey(key)
+            myKey = _RegKey.OpenSubKey(key)
             If Not myKey Is Nothing Then
                 Return myKey.GetValue(name).ToString()
             Else
@@ -88,16 +87,18 @@ Public Class RegistryManager
             End If
         Catch ex As Exception
             Return Nothing
+        Finally
+            If Not myKey Is Nothing Then myKey.Close()
         End Try
     End Function
 
     Public Shared Sub setRegistry(ByVal key As String, ByVal name As String, ByVal value As String, ByVal RegKey As RegKey)
 
         Dim Reg As RegistryKey = Registry.CurrentUser
+        If RegKey = RegKey.HKLM Then Reg = Registry.LocalMachine
         Dim myKey As RegistryKey = Reg.OpenSubKey(key, True)
         If myKey Is Nothing Then
-            Reg.CreateSubKey(key)
-            myKey = Reg.OpenSubKey(key, True)
+            myKey = Reg.CreateSubKey(key)
         End If
 
         ' The value is written as a string.
