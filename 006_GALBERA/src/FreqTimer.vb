@@ -44,7 +44,7 @@ Public Class FreqTimer
 		End If
 
 		' Ticks divided by ticks per millisecond, e.g. 7372 ticks at 3686 per ms gives 2.
-		Return (nEnd - m_start) / m_frequency
+		Return (nEnd - m_start) \ m_frequency
 
 	End Function
 
