@@ -79,9 +79,9 @@ Partial Public Class GALBERA_Main
         ExportStart()
         ExportStartLog()
 
-        ' Ports above 10 use the device-path form, so 12 gives "\$device\COM12". Ports up to and
-        ' including 10 use the short form, so 3 gives "COM3:".
-        If NumericUpDown1.Value > 10 Then
+        ' Ports from 10 up use the device-path form, so 12 gives "\$device\COM12". Ports up to and
+        ' including 9 use the short form, so 3 gives "COM3:".
+        If NumericUpDown1.Value >= 10 Then
             moGPS.ComPort = "\$device\COM" & NumericUpDown1.Value
         Else
             moGPS.ComPort = "COM" & NumericUpDown1.Value & ":"
@@ -103,6 +103,8 @@ Partial Public Class GALBERA_Main
             cmdExportManual.Visible = True
             If moOptions.penuExportPeriod <> GALBERA_Options.eExportPeriod.eExportPeriod_Manual Then
                 cmdExportManual.Text = "Marker"
+            Else
+                cmdExportManual.Text = "Export"
             End If
         ElseIf moOptions.penuExportPeriod = GALBERA_Options.eExportPeriod.eExportPeriod_Manual Then
             cmdExportManual.Visible = True
@@ -239,7 +241,7 @@ Partial Public Class GALBERA_Main
 
         Dim oPos As UpdatePosition = CType(pos, UpdatePosition)
         Try
-            eState = OpenNETCF.IO.Serial.GPS.StatusType.OK
+            eState = OpenNETCF.IO.Serial.GPS.StatusType.NotSet
             If moGPS IsNot Nothing Then eState = moGPS.GpsState
             Select Case eState
                 Case OpenNETCF.IO.Serial.GPS.StatusType.NotSet
