@@ -383,11 +383,11 @@ Partial Public Class GALBERA_Main
         Dim osps As OpenNETCF.IO.Serial.Port
         Dim yData As Byte
         ' The port name is fixed here and does not come from the options. The baud rate does,
-        ' while ByteSize is taken from NumericUpDown1.
+        ' while ByteSize is 8 to match the 8N1 framing set below.
         osps = New OpenNETCF.IO.Serial.Port("COM5:")
 
         osps.Settings.BaudRate = CType(moOptions.pnBuadRate, OpenNETCF.IO.Serial.BaudRates)
-        osps.Settings.ByteSize = NumericUpDown1.Value
+        osps.Settings.ByteSize = 8
         osps.Settings.Parity = OpenNETCF.IO.Serial.Parity.None
         osps.Settings.StopBits = OpenNETCF.IO.Serial.StopBits.One
         osps.Open()
@@ -816,6 +816,8 @@ Partial Public Class GALBERA_Main
 
         oBorderColor = New Drawing.Pen(Drawing.Color.LightGoldenrodYellow)
         oFilledBrush = New Drawing.Pen(Drawing.Color.LightGreen)
+        Dim oFont As New System.Drawing.Font("Verdana", 8, FontStyle.Regular)
+        Dim oTextBrush As New SolidBrush(Drawing.Color.Black)
 
         ' Positions come from moSatelites. moUpdateSat only decides above whether anything is
         ' painted.
@@ -839,9 +841,15 @@ Partial Public Class GALBERA_Main
 
             End If
 
-            ogrSat.DrawString(oSat.ID.ToString, New System.Drawing.Font("Verdana", 8, FontStyle.Regular), _
-                                              New SolidBrush(Drawing.Color.Black), nSatSx + 5, nSatSy + 5)
+            ogrSat.DrawString(oSat.ID.ToString, oFont, _
+                                              oTextBrush, nSatSx + 5, nSatSy + 5)
         Next
+
+        oTextBrush.Dispose()
+        oFont.Dispose()
+        oFilledBrush.Dispose()
+        oBorderColor.Dispose()
+        oPen.Dispose()
 
     End Sub
 
