@@ -305,7 +305,7 @@ Partial Public Class GALBERA_Main
                 If oFile IsNot Nothing Then
                     oFile.WriteLine("<Placemark>")
                     If msCurrentMarker <> "" Then
-                        oFile.WriteLine("<name>" + msCurrentMarker + "-" + Format(Now, "yyyyMMddHHmmss") + "</name>")
+                        oFile.WriteLine("<name>" + msCurrentMarker.Replace("&", "&amp;").Replace("<", "&lt;").Replace(">", "&gt;") + "-" + Format(Now, "yyyyMMddHHmmss") + "</name>")
                     Else
                         oFile.WriteLine("<name>" + Format(Now, "yyyyMMddHHmmss") + "</name>")
                     End If
@@ -336,7 +336,7 @@ Partial Public Class GALBERA_Main
                 ' satellite update exists.
                 Dim oLastSatUpdate As UpdateSatellite = moLastSatUpdate
                 If oLastSatUpdate IsNot Nothing Then
-                    sHeader = "Time Stamp," + Format(Now, "MMMM dd yyyy hh:mm:ss") + ControlChars.CrLf
+                    sHeader = "Time Stamp," + Format(Now, "MMMM dd yyyy HH:mm:ss") + ControlChars.CrLf
                     sHeader = sHeader + "Marker," + msCurrentMarker + ControlChars.CrLf
 
                     For Each sat As Satellite In moSatelites
@@ -478,6 +478,7 @@ Partial Public Class GALBERA_Main
         mdZoomDeltaY = (oLargeMap.Height - PictureBox1.Height) / kMaxZoomIndex
 
         ResetOffsets(oLargeMap)
+        If moLargeMapBitmap IsNot Nothing Then moLargeMapBitmap.Dispose()
         moLargeMapBitmap = oLargeMap
         DrawMapImage()
         Try
@@ -535,6 +536,7 @@ Partial Public Class GALBERA_Main
     End Sub
     Private Sub ResetOffsets(ByVal i_oLargeBitmap As Bitmap)
         mbolIsDragging = False
+        If i_oLargeBitmap Is Nothing Then Return
         ' Centres the view. In the 640/240 example at index 2 the offset is 100, half of the
         ' allowed 200.
         mnOffsetX = (i_oLargeBitmap.Width - mdZoomDeltaX * (kMaxZoomIndex - mnZoomIndex) - PictureBox1.Width) / 2

@@ -66,6 +66,10 @@ Public Class GalberaMapExportTests
                 Dim oOptions As GALBERA_Options = s.Member("moOptions")
                 oOptions.pnMapWidth = oPicture.Width + 80
                 oOptions.pnMapHeight = oPicture.Height + 80
+                ' Zooming before any map has loaded only moves the zoom step.
+                s.Click("mnuZoomOut_Click")
+                Assert.Equal(3, s.Member("mnZoomIndex"))
+                s.Click("mnuZoomIn_Click")
                 s.Click("cmdGPSStartStop_Click")
                 s.WaitLog("Map Load Time")
                 GalberaSession.Pump(Function() oPicture.Image IsNot Nothing AndAlso s.Member("moMapquest") Is Nothing)
