@@ -362,6 +362,7 @@ Public Class GALBERA_Options
 
         Dim objRead As TextReader
         objRead = File.OpenText(sConfigFile)
+        Try
 
         Dim sRead As String = objRead.ReadLine
         Do Until sRead Is Nothing
@@ -442,7 +443,9 @@ Public Class GALBERA_Options
             sRead = objRead.ReadLine
         Loop
 
-        objRead.Close()
+        Finally
+            objRead.Close()
+        End Try
 
     End Sub
     Public Function ConfigFile() As String
