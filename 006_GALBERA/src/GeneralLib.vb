@@ -567,7 +567,7 @@ Module GeneralLib
 
             sRet = sPart1 & sVal & sPart2
 
-            nStart = InStr(nEnd, sRet, sVariable)
+            nStart = InStr(nStart + sVal.Length, sRet, sVariable)
 
         Loop
 
