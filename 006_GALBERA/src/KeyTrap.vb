@@ -90,7 +90,7 @@ Class KeyTrap
         mbIsReading = False
         If moThread Is Nothing = False Then
             ' Let the Search method finish before we dispose of the thread.
-            Thread.Sleep(mnSleep * 2)
+            If Not moThread Is Thread.CurrentThread Then moThread.Join()
             moThread = Nothing
         End If
 
