@@ -36,7 +36,7 @@ Public Class MapquestMap
 
     Public Function RequestNewMapASync(ByVal i_dblLong As Double, ByVal i_dblLat As Double, ByVal i_nZoom As Integer) As Boolean
         ' Coordinates are rounded to four decimals before use, so -122.419416 becomes "-122.4194".
-        Return RequestNewMapASync(CStr(Math.Round(i_dblLong, 4)), CStr(Math.Round(i_dblLat, 4)), CStr(i_nZoom))
+        Return RequestNewMapASync(Math.Round(i_dblLong, 4).ToString(System.Globalization.CultureInfo.InvariantCulture), Math.Round(i_dblLat, 4).ToString(System.Globalization.CultureInfo.InvariantCulture), CStr(i_nZoom))
     End Function
 
     ''' <summary>
@@ -91,7 +91,7 @@ Public Class MapquestMap
             'Get the web page reference
             mowr = WebRequest.Create(pstrOpeningAddress)
             Dim i_oWebResponse As WebResponse = mowr.GetResponse()
-            If mbolAbort Then GoTo CloseStream
+            If mbolAbort Then i_oWebResponse.Close() : GoTo CloseStream
 
             Dim i_oStreamReader As New StreamReader(i_oWebResponse.GetResponseStream())
             Dim i_sHTMLSource As String = i_oStreamReader.ReadToEnd()
@@ -107,15 +107,19 @@ Public Class MapquestMap
             End If
             ' InStr positions are 1-based, so one is subtracted for Substring.
             Dim i_nURLEndLoc As Integer = InStr(i_nURLStartLoc, i_sHTMLSource, Chr(34), CompareMethod.Binary)
-            Dim i_sImageURL As String = i_sHTMLSource.Substring(i_nURLStartLoc - 1, i_nURLEndLoc - i_nURLStartLoc + 1)
+            Dim i_sImageURL As String = i_sHTMLSource.Substring(i_nURLStartLoc - 1, i_nURLEndLoc - i_nURLStartLoc)
 
             mowr = WebRequest.Create(i_sImageURL)
             Dim i_oData As WebResponse = mowr.GetResponse()
-            If mbolAbort Then GoTo CloseStream
+            If mbolAbort Then i_oData.Close() : GoTo CloseStream
 
             Dim i_oBinaryReader As New BinaryReader(i_oData.GetResponseStream)
             Dim i_oBinaryWriter As New BinaryWriter(File.Create(i_sFilename))
-            i_oBinaryWriter.Write(i_oBinaryReader.ReadBytes(CInt(i_oData.ContentLength)))
+            Dim i_abBuffer As Byte() = i_oBinaryReader.ReadBytes(4096)
+            While i_abBuffer.Length > 0
+                i_oBinaryWriter.Write(i_abBuffer)
+                i_abBuffer = i_oBinaryReader.ReadBytes(4096)
+            End While
             i_oBinaryWriter.Flush()
             i_oBinaryWriter.Close()
             i_oBinaryReader.Close()
