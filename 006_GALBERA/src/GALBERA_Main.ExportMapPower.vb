@@ -501,7 +501,7 @@ Partial Public Class GALBERA_Main
         End If
 
         moMapquest = New YahooMap
-        If Not moMapquest.RequestNewMapASync(txtLongitude.Text, txtLatitude.Text, CStr(moOptions.pnMapZoomLevel), CStr(moOptions.pnMapWidth), CStr(moOptions.pnMapHeight)) Then
+        If Not moMapquest.RequestNewMapASync(CDbl(txtLongitude.Text).ToString(CultureInfo.InvariantCulture), CDbl(txtLatitude.Text).ToString(CultureInfo.InvariantCulture), CStr(moOptions.pnMapZoomLevel), CStr(moOptions.pnMapWidth), CStr(moOptions.pnMapHeight)) Then
             AddDebugInvoke("Error refreshing map")
         End If
     End Sub

@@ -28,7 +28,7 @@ Public Class YahooMap
         End If
     End Sub
     Public Function RequestNewMapASync(ByVal i_dblLong As Double, ByVal i_dblLat As Double, ByVal i_nZoom As Integer, ByVal i_nWidth As Integer, ByVal i_nHeight As Integer) As Boolean
-        Return RequestNewMapASync(CType(Math.Round(i_dblLong, 4), String), CType(Math.Round(i_dblLat, 4), String), CType(i_nZoom, String), CType(i_nWidth, String), CType(i_nHeight, String))
+        Return RequestNewMapASync(Math.Round(i_dblLong, 4).ToString(System.Globalization.CultureInfo.InvariantCulture), Math.Round(i_dblLat, 4).ToString(System.Globalization.CultureInfo.InvariantCulture), CType(i_nZoom, String), CType(i_nWidth, String), CType(i_nHeight, String))
     End Function
 
     Public Function RequestNewMapASync(ByVal i_sLong As String, ByVal i_sLat As String, ByVal i_sZoom As String, ByVal i_sWidth As String, ByVal i_sHeight As String) As Boolean
@@ -87,7 +87,10 @@ Public Class YahooMap
             mowr = WebRequest.Create(pstrOpeningAddress)
             response = mowr.GetResponse
 
-            If mbolAbort Then Exit Try
+            If mbolAbort Then
+                response.Close()
+                Exit Try
+            End If
 
             Dim xmlDoc As XmlDocument = New XmlDocument()
             xmlDoc.Load(response.GetResponseStream())
@@ -97,7 +100,10 @@ Public Class YahooMap
             mowr = WebRequest.Create(sPath)
             response = mowr.GetResponse
 
-            If mbolAbort Then Exit Try
+            If mbolAbort Then
+                response.Close()
+                Exit Try
+            End If
 
             br = New BinaryReader(response.GetResponseStream())
             fr = New BinaryWriter(IO.File.Create(sRetMapLoc))
@@ -105,8 +111,13 @@ Public Class YahooMap
                 While True
                     fr.Write(br.ReadByte())
                 End While
-            Catch ex As Exception
+            Catch ex As EndOfStreamException
 
+            Catch ex As Exception
+                fr.Close()
+                br.Close()
+                response.Close()
+                Throw
             End Try
             fr.Flush()
             fr.Close()
