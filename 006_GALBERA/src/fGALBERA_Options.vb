@@ -61,9 +61,9 @@ Public Class fGALBERA_Options
 
         cboPeriod.SelectedIndex = moOptions.penuExportPeriod
         ' Numbers are shown as text here and read back with Val in SaveOptions.
-        txtPeriodLogitude.Text = moOptions.pdExportPerionLogitude
-        txtPeriodLatitude.Text = moOptions.pdExportPerionLatitude
-        txtPeriodTime.Text = moOptions.pdExportPeriodSeconds
+        txtPeriodLogitude.Text = Convert.ToString(moOptions.pdExportPerionLogitude, Globalization.CultureInfo.InvariantCulture)
+        txtPeriodLatitude.Text = Convert.ToString(moOptions.pdExportPerionLatitude, Globalization.CultureInfo.InvariantCulture)
+        txtPeriodTime.Text = Convert.ToString(moOptions.pdExportPeriodSeconds, Globalization.CultureInfo.InvariantCulture)
         txtMarker.Text = moOptions.psExportPeriodMarker
         cboMarkerPrompt.Checked = moOptions.pbExportManualPromptMarker
         chkExportLog.Checked = moOptions.pbExportLog
