@@ -13,7 +13,7 @@ namespace System.Data.SqlServerCe
     /// '+' next to a string literal becomes '||'; CREATE [NON]CLUSTERED INDEX i ON t makes index t_i (CE index names
     /// are per table, SQLite's are global); INFORMATION_SCHEMA.INDEXES lists them under their CE names, and
     /// INFORMATION_SCHEMA.TABLES the tables.
-    /// ALTER TABLE t ADD CONSTRAINT c DEFAULT (v) FOR col is run by AddDefault.
+    /// ALTER TABLE t ALTER COLUMN col SET DEFAULT v is run by AddDefault.
     /// </summary>
     internal static class TSql
     {
@@ -25,7 +25,7 @@ namespace System.Data.SqlServerCe
         private static readonly Regex CreateIndex = new Regex(@"\bCREATE\s+(UNIQUE\s+)?(?:(?:NON)?CLUSTERED\s+)?INDEX\s+\[?(\w+)\]?\s+ON\s+\[?(\w+)\]?", RegexOptions.IgnoreCase);
         private static readonly Regex Indexes = new Regex(@"\bINFORMATION_SCHEMA\.INDEXES\b", RegexOptions.IgnoreCase);
         private static readonly Regex Tables = new Regex(@"\bINFORMATION_SCHEMA\.TABLES\b", RegexOptions.IgnoreCase);
-        private static readonly Regex AddDefaultSql = new Regex(@"^\s*ALTER\s+TABLE\s+\[?(\w+)\]?\s+ADD\s+CONSTRAINT\s+\[?(\w+)\]?\s+DEFAULT\s+(.+?)\s+FOR\s+\[?(\w+)\]?\s*;?\s*$", RegexOptions.IgnoreCase | RegexOptions.Singleline);
+        private static readonly Regex AddDefaultSql = new Regex(@"^\s*ALTER\s+TABLE\s+\[?(\w+)\]?\s+ALTER\s+COLUMN\s+\[?(\w+)\]?\s+SET\s+DEFAULT\s+(.+?)\s*;?\s*$", RegexOptions.IgnoreCase | RegexOptions.Singleline);
 
         // strftime pattern per DATEPART part; DATEDIFF truncates both dates to the part and counts units between.
         private static readonly Dictionary<string, string> Parts = new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase)
@@ -226,7 +226,7 @@ namespace System.Data.SqlServerCe
         public static void AddDefault(SqlCeCommand command, string sql)
         {
             Match m = AddDefaultSql.Match(sql);
-            string table = m.Groups[1].Value, name = m.Groups[2].Value, value = m.Groups[3].Value, column = m.Groups[4].Value;
+            string table = m.Groups[1].Value, column = m.Groups[2].Value, value = m.Groups[3].Value;
             bool found = false, hasDefault = false;
             using (SqliteCommand info = command.Build("PRAGMA table_info([" + table + "])"))
             using (SqliteDataReader reader = info.ExecuteReader())
@@ -244,7 +244,7 @@ namespace System.Data.SqlServerCe
                 throw new SqlCeException("The column name is not valid. [ Node name (if any) = ,Column name = " + column + " ]", 25090);
             if (hasDefault)
                 return;
-            string trigger = "CREATE TRIGGER [" + name + "] AFTER INSERT ON [" + table + "] WHEN NEW.[" + column + "] IS NULL BEGIN " +
+            string trigger = "CREATE TRIGGER [DF_" + table + "_" + column + "] AFTER INSERT ON [" + table + "] WHEN NEW.[" + column + "] IS NULL BEGIN " +
                 "UPDATE [" + table + "] SET [" + column + "] = " + value + " WHERE rowid = NEW.rowid; END";
             using (SqliteCommand create = command.Build(trigger))
             {

@@ -25,14 +25,16 @@ Public Class ClientDatabaseSchema
     ''' Compact returns, so a failed Compact leaves RepairDatabase using the previous one.
     ''' </summary>
     Public Shared Sub SetClientPassword(ByVal Password As String)
-        Dim en As New SqlCeEngine(AppConfig.conn_sigsafe)
-        en.Compact("Data Source=;Password=" + Password + "")
+        Using en As New SqlCeEngine(AppConfig.conn_sigsafe)
+            en.Compact("Data Source=;Password=" + Password + "")
+        End Using
         clientPassword = Password
     End Sub
 
     Public Shared Sub ShrinkDatabase()
-        Dim en As New SqlCeEngine(AppConfig.conn_sigsafe)
-        en.Shrink()
+        Using en As New SqlCeEngine(AppConfig.conn_sigsafe)
+            en.Shrink()
+        End Using
     End Sub
 
     ''' <summary>
@@ -40,8 +42,9 @@ Public Class ClientDatabaseSchema
     ''' SetClientPassword or the property.
     ''' </summary>
     Public Shared Sub RepairDatabase()
-        Dim en As New SqlCeEngine(AppConfig.conn_sigsafe)
-        en.Repair(AppConfig.conn_sigsafe + ";Password=" + clientPassword + "", RepairOption.RecoverCorruptedRows)
+        Using en As New SqlCeEngine(AppConfig.conn_sigsafe)
+            en.Repair(AppConfig.conn_sigsafe + ";Password=" + clientPassword + "", RepairOption.RecoverCorruptedRows)
+        End Using
     End Sub
 
     ''' <summary>
@@ -65,8 +68,9 @@ Public Class ClientDatabaseSchema
         End Try
 
 
-        Dim en As New SqlCeEngine(AppConfig.conn_sigsafe)
-        en.CreateDatabase()
+        Using en As New SqlCeEngine(AppConfig.conn_sigsafe)
+            en.CreateDatabase()
+        End Using
 
     End Sub
 
@@ -87,8 +91,8 @@ Public Class ClientDatabaseSchema
             Case "tblLocations"
                 cmd.CommandText = "ALTER TABLE tblLocations ADD is_current bit NULL"
                 cmd.ExecuteNonQuery()
-                ' The column has to exist before the default constraint that names it.
-                cmd.CommandText = "ALTER TABLE tblLocations ADD CONSTRAINT [DF_tblLocations_is_current]  DEFAULT ((0)) FOR [is_current]"
+                ' The column has to exist before its default can be set.
+                cmd.CommandText = "ALTER TABLE tblLocations ALTER COLUMN is_current SET DEFAULT 0"
                 cmd.ExecuteNonQuery()
                 cmd.CommandText = "CREATE NONCLUSTERED INDEX IDX_lastedit_date ON tblLocations (lastedit_date)"
                 cmd.ExecuteNonQuery()
