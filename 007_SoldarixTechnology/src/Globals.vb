@@ -36,14 +36,15 @@ Module Globals
     ''' </summary>
     Function isLoggedOut() As Boolean
         Dim Conn As New SqlCeConnection
-        Dim DR As SqlCeDataReader
+        Dim DR As SqlCeDataReader = Nothing
+        Dim cmd As SqlCeCommand = Nothing
         Dim Sql As String = Nothing
 
         Try
             Conn.ConnectionString = AppConfig.conn_sigsafe.ToString
             Conn.Open()
 
-            Dim cmd As New SqlCeCommand
+            cmd = New SqlCeCommand
 
             cmd.CommandType = CommandType.Text
             cmd.Connection = Conn
@@ -67,6 +68,8 @@ Module Globals
         Catch ex As Exception
             Return False
         Finally
+            If DR IsNot Nothing Then DR.Dispose()
+            If cmd IsNot Nothing Then cmd.Dispose()
             Conn.Close()
             Conn.Dispose()
         End Try
@@ -79,14 +82,15 @@ Module Globals
     Function isBreamToday() As Boolean
 
         Dim Conn As New SqlCeConnection
-        Dim DR As SqlCeDataReader
+        Dim DR As SqlCeDataReader = Nothing
+        Dim cmd As SqlCeCommand = Nothing
         Dim Sql As String = Nothing
 
         Try
             Conn.ConnectionString = AppConfig.conn_sigsafe.ToString
             Conn.Open()
 
-            Dim cmd As New SqlCeCommand
+            cmd = New SqlCeCommand
 
             cmd.CommandType = CommandType.Text
             cmd.Connection = Conn
@@ -113,6 +117,8 @@ Module Globals
         Catch ex As Exception
             Return False
         Finally
+            If DR IsNot Nothing Then DR.Dispose()
+            If cmd IsNot Nothing Then cmd.Dispose()
             Conn.Close()
             Conn.Dispose()
         End Try
