@@ -48,6 +48,7 @@ Public Class frmBREEAM
 
         ' A new clock watcher is made on each activation and released on deactivation, so the
         ' label only updates while this form is showing.
+        If _statetime IsNot Nothing Then _statetime.Dispose()
         _statetime = New SystemState(SystemProperty.ClockTime)
         ' Fills the label at once instead of waiting for the next clock change; the handler
         ' ignores its arguments, so Nothing is fine.
@@ -56,7 +57,8 @@ Public Class frmBREEAM
     End Sub
 
     Private Sub frmBREEAM_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Deactivate
-        ' Clearing the WithEvents field unhooks Time_Changed.
+        ' Disposing the watcher releases its notifications; clearing the WithEvents field unhooks Time_Changed.
+        If _statetime IsNot Nothing Then _statetime.Dispose()
         _statetime = Nothing
     End Sub
 

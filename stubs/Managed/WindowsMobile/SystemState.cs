@@ -35,7 +35,7 @@ namespace Microsoft.WindowsMobile.Status
     /// SynchronizationContext of the thread that made it (the UI thread for forms), when it changes:
     /// the clock each new minute, the battery strength when the level changes, the battery state when
     /// mains power or the low/critical band changes.</summary>
-    public class SystemState
+    public class SystemState : IDisposable
     {
         private readonly SystemProperty _property;
         private readonly SynchronizationContext _context;
@@ -55,6 +55,12 @@ namespace Microsoft.WindowsMobile.Status
         public event ChangeEventHandler Changed;
 
         public object CurrentValue { get { return Read(); } }
+
+        /// <summary>Stops watching: no Changed event is raised after this.</summary>
+        public void Dispose()
+        {
+            _timer.Dispose();
+        }
 
         /// <summary>Desktop (cradle) connections: this machine has none.</summary>
         public static int ConnectionsDesktopCount { get { return 0; } }
