@@ -42,6 +42,9 @@ Partial Public Class frmBREEAMToday
     Private Sub frmBREEAMToday_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Deactivate
         ' Clearing the WithEvents field detaches the Changed handler, so the hidden form stops
         ' updating its label.
+        If _statetime IsNot Nothing Then
+            _statetime.Dispose()
+        End If
         _statetime = Nothing
     End Sub
 
