@@ -38,6 +38,8 @@ Public Class frmConfig
 
             Me.ResumeLayout()
         Catch ex As Exception
+            System.Windows.Forms.Cursor.Current = Cursors.Default
+            Me.ResumeLayout()
             MsgBox("Sorry there was a problem loading the Locations. Please contact IT support.", vbExclamation + vbApplicationModal, My.Resources.application_name)
             Exit Sub
         End Try
