@@ -87,9 +87,16 @@ Public Class frmConfigAdd
 
       Exit Sub
     End If
+    'check perimeter is a number.
+    If Not IsNumeric(txtGPSPerim.Text) Then
+      MessageBox.Show(message.GetMessage("MainMessage", 17), My.Resources.application_name, _
+          MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
+
+      Exit Sub
+    End If
     g_Location.is_current = chkCurrent.Checked
     g_Location.location_name = txtLocationName.Text
-    ' CInt throws on non-numeric text such as "abc", and rounds "50.6" to 51.
+    ' CInt rounds "50.6" to 51.
     g_Location.gps_perimeter = CInt(txtGPSPerim.Text)
     g_Location.client_id = g_Device.client_id
 
