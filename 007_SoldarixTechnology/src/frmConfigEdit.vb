@@ -48,7 +48,9 @@ Public Class frmConfigEdit
 
             lblDateTime.Text = DateTimeHelper.LocalTime.ToString("HH:mm tt")
             ' Activated follows Load, so this small logo replaces the large one set there.
+            Dim oldLogo As Image = imgLogo.Image
             imgLogo.Image = New Bitmap(General.AppLogoPathSml)
+            If oldLogo IsNot Nothing Then oldLogo.Dispose()
             txtLocationName.Text = g_Location.location_name
             txtGPSlat.Text = g_Location.gps_latitude.ToString
             txtGPSLon.Text = g_Location.gps_longitude.ToString
@@ -107,12 +109,14 @@ Public Class frmConfigEdit
         If txtLocationName.Text.Length <= 0 Then
             MessageBox.Show(objMessage.GetMessage("ConfigMessage", 8), My.Resources.application_name, MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
             Exit Sub
+        ElseIf Not IsNumeric(txtGPSPerim.Text) Then
+            MessageBox.Show(objMessage.GetMessage("MainMessage", 17), My.Resources.application_name, MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
+            Exit Sub
         Else
 
             g_Location.is_current = chkCurrent.Checked
             g_Location.location_name = txtLocationName.Text
-            ' CInt rounds half to even, so "50.5" saves 50, and it throws on empty or non-numeric
-            ' text.
+            ' CInt rounds half to even, so "50.5" saves 50.
             g_Location.gps_perimeter = CInt(txtGPSPerim.Text)
 
             ' "Searching..." fails IsNumeric, so no prompt appears and the stored coordinates are

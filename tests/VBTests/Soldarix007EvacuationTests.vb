@@ -85,6 +85,12 @@ Public Class Soldarix007EvacuationTests
 
         Dim edit As Form = Tap(config, "btnEdit", "frmConfigEdit")
         Assert.Equal("East Yard", Find(edit, "txtLocationName").Text)
+        ' An empty perimeter is refused with a message and the form stays.
+        Find(edit, "txtGPSPerim").Text = ""
+        ClickOn(edit, "imgNext")
+        Assert.Contains("Please fill in all the required fields", Boxes.Single())
+        Assert.True(edit.Visible)
+        Boxes.Clear()
         Find(edit, "txtLocationName").Text = "East Yard Gate"
         Find(edit, "txtGPSPerim").Text = "250"
         config = Tap(edit, "imgNext", "frmConfig")
