@@ -43,7 +43,9 @@ Public Class frmDiagnostic
     End Sub
 
     Private Sub frmDiagnostic_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+        Dim oldLogo As Image = imgLogo.Image
         imgLogo.Image = New Bitmap(General.AppLogoPathLrg)
+        If oldLogo IsNot Nothing Then oldLogo.Dispose()
 
         lblDateTime.Text = OpenNETCF.WindowsCE.DateTimeHelper.LocalTime.ToString("MMM d, HH:mm")
         lblVersion.Text = "Version: " + My.Resources.application_version

@@ -22,7 +22,9 @@ Public Class frmEvacuationSignature
     ''' </summary>
     Private Sub frmEvacuationSignature_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
 
+        Dim oldBackground As Image = imgSignature.BackgroundImage
         imgSignature.BackgroundImage = New Bitmap(General.AppBgSignHerePath)
+        If oldBackground IsNot Nothing Then oldBackground.Dispose()
         imgSignature.Clear()
         showNext(False)
 
