@@ -65,9 +65,9 @@ Public Class frmHS
                             Dim linData As String
                             Do
                                 linData = sr.ReadLine
-                                ' ReadLine strips line breaks, so lines are joined with no
-                                ' separator. The final Nothing adds nothing.
-                                v_html &= linData
+                                ' ReadLine strips line breaks, so each line is followed by a
+                                ' line break. The final Nothing adds nothing.
+                                If linData IsNot Nothing Then v_html &= linData & vbCrLf
                             Loop Until (linData Is Nothing)
                             sr.Close()
                         End Using
