@@ -189,6 +189,13 @@ Public Class frmPurposeVisit
                         item.BackColor = Color.White  '---unset ItemCheck Backcolor
                         item.ForeColor = Color.FromArgb(0, 85, 150) '---unset ItemCheck Color
 
+                        ' Only the row holding the chosen purpose clears it: the uncheck of the
+                        ' previous row while another row is checked keeps the new choice.
+                        If g_VisitType.visit_type_id = Convert.ToInt32(item.Tag.ToString) Then
+                            Me.imgNext.Visible = False '---disable NEXT button
+                            g_VisitType.visit_type_id = 0
+                        End If
+
                     End If
 
                 Else '--- For all other ListViewItems that was not checked

@@ -78,6 +78,14 @@ Public Class Soldarix007RegistrationTests
                 f = Details(f, person(1), person(2), "0700")
             End If
             f = Tap(RegisterPrints(f), "imgNext", "frmPurposeVisit")
+            If person(1) = "Ed" Then
+                ' A purpose ticked and unticked again leaves none: Next hides. Ticking a row above
+                ' another ticked one moves the choice and keeps Next.
+                Pick(f, "lvJobPurpose", "Delivery")
+                CType(Ctl(f, "lvJobPurpose"), ListView).Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "Delivery").Checked = False
+                Assert.False(Ctl(f, "imgNext").Visible)
+                Pick(f, "lvJobPurpose", "Delivery")
+            End If
             Sign(Induct(Tap(Pick(f, "lvJobPurpose", person(3)), "imgNext", "frmPPE"), person(1) = "Vera"))
         Next
 
