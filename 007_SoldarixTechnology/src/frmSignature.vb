@@ -92,6 +92,8 @@ Partial Public Class frmSignature
         Dim facade As New FinalHandler
         Dim times As New TimesHandler
 
+        If _is_set_onceonly Then Exit Sub
+
         Try
             ' Guards against a second save while this one runs, because DoEvents below lets
             ' further taps reach this handler. The Finally block always clears it again.
