@@ -17,16 +17,20 @@ CType(37, Microsoft.WindowsMobile.Status.SystemProperty))
         Select Case Code.Utilities.General.AppUserState
             Case Code.Utilities.General.UserState.HasNoLocationUser
 
-                ' Clears both highlights; the stored user_type_id is kept but is not shown as
-                ' selected.
+                ' Clears both highlights; the stored user_type_id is kept and shown as
+                ' selected below.
                 ResetButtons()
 
                 Select Case g_User.user_type_id
                     Case Constants.UserType.LabourOnly
-                        Globals.g_User.user_type_id = Constants.UserType.LabourOnly
+                        Me.btnLabour.GradientColors.StartColor = Color.FromArgb(0, 164, 228)
+                        Me.btnLabour.GradientColors.EndColor = Color.FromArgb(0, 164, 228)
+                        Me.btnLabour.Refresh()
                     Case Constants.UserType.Bonofide
 
-                        Globals.g_User.user_type_id = Constants.UserType.Bonofide
+                        Me.btnBonafide.GradientColors.StartColor = Color.FromArgb(0, 164, 228)
+                        Me.btnBonafide.GradientColors.EndColor = Color.FromArgb(0, 164, 228)
+                        Me.btnBonafide.Refresh()
 
                 End Select
 
