@@ -278,9 +278,10 @@ Public Class frmSupplier
                 End If
 
                 If txtSupplierName.Text.Length > 0 And ddlSuppliers.SelectedIndex = 0 Then
-                    ' A new guid is made only once, so pressing Next again after going back reuses
-                    ' the same new supplier. ResetForm clears it.
-                    If g_Supplier.supplier_guid = Guid.Empty Then
+                    ' A new guid is made only when none exists or the name differs, so pressing Next
+                    ' again after going back reuses the same new supplier. ResetForm clears it.
+                    If g_Supplier.supplier_guid = Guid.Empty OrElse _
+                        Not g_Supplier.supplier_name = txtSupplierName.Text.ToString Then
                         g_Supplier.supplier_guid = Guid.NewGuid
                         g_Supplier.supplier_name = txtSupplierName.Text.ToString
                         g_Supplier.client_id = g_Device.client_id

@@ -163,6 +163,9 @@ Public Class Soldarix007RegistrationTests
         Dim f As Form = Again(Tap(NewUser(), "btnSubContractor", "frmUserType"), "frmFirstTime")
         f = Again(Tap(Tap(f, "imgNext", "frmSubContractorType"), "btnLabour", "frmSubContractorType"), "frmUserType")
         f = Again(Tap(f, "imgNext", "frmSupplier"), "frmSubContractorType")
+        ' A company from the list, then Back and a new one typed: the new one is kept.
+        Choose(f, "ddlSuppliers", CType(Ctl(f, "ddlSuppliers"), ComboBox).FindStringExact("Acme Scaffolding"))
+        f = Tap(Tap(f, "imgNext", "frmUserName"), "imgBack", "frmSupplier")
         Choose(f, "ddlSuppliers", 0)
         Refused(f, "imgNext", "Please enter a Contractor Name.")
         Ctl(f, "txtSupplierName").Focus()
@@ -192,6 +195,7 @@ Public Class Soldarix007RegistrationTests
 
         ' Going back and forth left one registration: the user, the three prints, one visit.
         Assert.Single(Rows("SELECT u.user_guid FROM tblUsers u JOIN tblTimes t ON t.user_guid = u.user_guid WHERE u.first_name = 'Dora' AND u.mobile = '0799'"))
+        Assert.Equal("Bolt", Rows("SELECT s.supplier_name FROM tblUsers u JOIN tblSuppliers s ON s.supplier_guid = u.supplier_guid WHERE u.first_name = 'Dora'").Single()(0))
         Assert.Equal(3, Rows("SELECT fingerprint_guid FROM tblFingerPrints").Count)
     End Sub
 
