@@ -13,9 +13,9 @@ Public Class frmSyncProgress
         imgLogo.Image = New Bitmap(General.AppLogoPathLrg)
         pBar.Value = 1
         Dim shortestTimeOut As Integer = DeviceUtilities.ShortestTimeoutInterval()
-        ' Seconds to milliseconds, e.g. 30 gives 30000, so resets fire no later than the shortest
-        ' device timeout.
-        resetTimer.Interval = shortestTimeOut * 1000
+        ' Half the timeout in milliseconds, e.g. 30 gives 15000, so resets fire well before the
+        ' shortest device timeout even when a tick is delayed.
+        resetTimer.Interval = shortestTimeOut * 500
         resetTimer.Enabled = True
     End Sub
 
