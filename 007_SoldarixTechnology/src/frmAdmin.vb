@@ -224,7 +224,6 @@ Public Class frmAdmin
             remoteFolder = "http://www.devicevendor.example/library/software/uploads/" & Globals.g_Device.device_id.ToString() & "/"
             'Input the path of the file you want to upload
             localFile = General.AppPath & "\Library\Database\sigsafe.sdf"
-            localFile = General.AppPath & "\Library\Database\readme.txt"
 
             ret = General.UploadFile(localFile, remoteFolder)
 

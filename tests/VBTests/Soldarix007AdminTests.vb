@@ -166,7 +166,7 @@ Public Class Soldarix007AdminTests
 
             Assert.Equal("Uploaded", Find(admin, "lblSendMsg").Text)
             Dim stored As String = Directory.GetFiles(Path.Combine(WebRoot, "uploads/library/software/uploads/7")).Single()
-            Assert.Equal(File.ReadAllBytes(Path.Combine(General.AppPath, "Library/Database/readme.txt")), File.ReadAllBytes(stored))
+            Assert.Equal(File.ReadAllBytes(_db), File.ReadAllBytes(stored))
         Finally
             WebRequest.DefaultWebProxy = oldProxy
         End Try
