@@ -1165,7 +1165,7 @@ Public Class frmHome
         'Reset the phone at midnight ... this prevents the odd refresh issue that seems to occur
         If DateTimeHelper.LocalTime.TimeOfDay.Hours = 23 _
           And DateTimeHelper.LocalTime.TimeOfDay.Minutes = 59 Then
-            OpenNETCF.WindowsCE.PowerManagement.HardReset()
+            DeviceUtilities.ForceSoftReset()
         End If
 
         'Update the screen to show the updated date

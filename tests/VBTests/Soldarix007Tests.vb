@@ -267,15 +267,23 @@ Public Class Soldarix007Tests
     Private Shared Sub StatusDisplay()
         FirstSync()
         Dim clock As String = Nothing
+        Dim record = Path.GetTempFileName()
+        Environment.SetEnvironmentVariable("STANDIN_LOG", record)
         Dim prompts = Run("No", Function(home)
                                     If clock Is Nothing Then
                                         clock = Text(home, "lblDateTime")
                                         Environment.SetEnvironmentVariable("BATTERY_PERCENT", "10")
+                                        ' The clock reaches 23:59, when the home screen restarts the device.
+                                        OpenNETCF.WindowsCE.DateTimeHelper.LocalTime = OpenNETCF.WindowsCE.DateTimeHelper.LocalTime.Date.AddSeconds(86338)
                                     End If
-                                    Return Text(home, "lblBatteryState") = "Battery Low"
+                                    Return Text(home, "lblBatteryState") = "Battery Low" AndAlso System.Text.RegularExpressions.Regex.IsMatch(File.ReadAllText(record), "(Soft|Hard)Reset")
                                 End Function)
+        Environment.SetEnvironmentVariable("STANDIN_LOG", Nothing)
 
         Assert.Empty(prompts)
+        Assert.Contains("SoftReset", File.ReadAllText(record))
+        Assert.DoesNotContain("HardReset", File.ReadAllText(record))
+        File.Delete(record)
         Assert.Equal(OpenNETCF.WindowsCE.DateTimeHelper.LocalTime.ToString("MMM d, "), clock.Substring(0, clock.IndexOf(",") + 2))
         Assert.NotEqual(0, CInt(Scalar("SELECT COUNT(*) FROM tblDeviceErrors WHERE error_message = 'Battery Low - 10'")))
     End Sub
