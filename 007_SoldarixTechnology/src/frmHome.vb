@@ -417,6 +417,7 @@ Public Class frmHome
         Dim filename As String = Nothing
         Dim path As String = Nothing
         Dim bytes As Integer
+        Dim isInstallShown As Boolean = False
 
         If isUpgradeValid() Then
 
@@ -465,6 +466,7 @@ Public Class frmHome
 
                                 'Show the Install button now
                                 General.UpdateControlVisibility(Me, btnInstall, True)
+                                isInstallShown = True
 
                                 'If forcing installation - then call the installation now
                                 If g_Device.is_forced_install Then
@@ -523,7 +525,8 @@ Public Class frmHome
                 ZendaRa.Code.Helpers.Win32.CoreDLL.ReleasePowerRequirement(_upt1Handle)
                 ZendaRa.Code.Helpers.Win32.CoreDLL.ReleasePowerRequirement(_att1Handle)
 
-                If File.Exists(filename) Then
+                'The package the Install button installs stays
+                If File.Exists(filename) And Not isInstallShown Then
                     File.Delete(filename)
                 End If
 

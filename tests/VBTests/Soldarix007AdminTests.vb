@@ -129,6 +129,20 @@ Public Class Soldarix007AdminTests
         WaitFor(Function() Recorded().Contains("SoldarixUpdate started"))
         Assert.Contains(New FileInfo(cab).Length & " bytes in ", Recorded())
         File.Delete(cab)
+
+        ' The home screen's timed download, while the device is unattended, keeps the package for its Install button.
+        Dim home As New frmHome()
+        General.AppUserState = General.ApplicationUserState.Normal
+        ZendaRa.DeviceUtilities.ForcePowerUnattended()
+        Try
+            GetType(frmHome).GetMethod("DeviceUpgradeTimer_Tick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(home, {Nothing, EventArgs.Empty})
+        Finally
+            ZendaRa.DeviceUtilities.ForcePowerOn()
+        End Try
+        ClickOn(home, "btnInstall")
+        Assert.Contains("A new version is avalaible to install. Would you like to Install Now?", _boxes)
+        home.Dispose()
+        File.Delete(cab)
     End Sub
 
     <Fact>
