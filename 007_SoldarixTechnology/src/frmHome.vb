@@ -269,8 +269,12 @@ Public Class frmHome
             'Add Event Handler to show the download progress
             AddHandler General.evtDownloading, AddressOf UpdateDownloadSize
 
-            'Initialise GPS Value and Add Event
-            _gps.EnableGPS()
+            'Initialise GPS Value and Add Event; a GPS that fails to open leaves the sync set up
+            Try
+                _gps.EnableGPS()
+            Catch ex As Exception
+                SoldarixException.DeviceLog(CStr(DateTimeHelper.LocalTime) & " - Error enabling the GPS", ex)
+            End Try
             AddHandler _gps.LocationChanged, AddressOf gps_Changed
             AddHandler _gps.DeviceStateChanged, AddressOf gps_Changed
 
