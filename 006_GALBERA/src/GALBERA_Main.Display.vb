@@ -392,8 +392,10 @@ Partial Public Class GALBERA_Main
         osps.Settings.StopBits = OpenNETCF.IO.Serial.StopBits.One
         osps.Open()
 
-        ' This loop runs on the form's thread and polls the port. It leaves only through Cancel on
-        ' a box showing received data.
+        ' This loop runs on the form's thread and polls the port. It leaves through Cancel on a box
+        ' showing received data, or when nothing has come in for the wait time set in the options.
+        Dim ntimer As New FreqTimer
+        ntimer.Reset()
         Do
 
             If osps.InBufferCount > 0 Then
@@ -411,6 +413,12 @@ Partial Public Class GALBERA_Main
                     Exit Do
                 End If
                 Me.Refresh()
+                ntimer.Reset()
+            ElseIf ntimer.GetElapseTime > moOptions.pnTotalWaitTime Then
+                MsgBox("No data received")
+                Exit Do
+            Else
+                Threading.Thread.Sleep(250)
             End If
 
         Loop

@@ -139,6 +139,27 @@ Public Class GalberaTests
             s.Click("cmdList_Click")
             Assert.Contains("COM3:", asListed)
             Assert.Equal(3D, CType(s.Member("NumericUpDown1"), NumericUpDown).Value)
+
+            ' The serial test on COM5, where nothing comes in before the connect wait ends (a byte only after 15 s).
+            Dim sQuiet As String = s.ExportDir & "/quiet"
+            Dim oQuiet As Diagnostics.Process = Diagnostics.Process.Start("socat", "pty,link=" & sQuiet & ",raw,echo=0 SYSTEM:'sleep 15; printf A; sleep 60'")
+            Environment.SetEnvironmentVariable("GPS_PORT_COM5", sQuiet)
+            Try
+                GalberaSession.Pump(Function() File.Exists(sQuiet))
+                Dim sBox As String = Nothing
+                GalberaSession.OnDialog(Function(f) f.GetType().Name = "MessageBoxForm",
+                    Sub(f)
+                        sBox = CStr(GalberaSession.Member(f, "msgbox_text"))
+                        Dim oButtons = f.Controls.OfType(Of Button)()
+                        Dim oPick As Button = If(oButtons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Cancel"), oButtons.First())
+                        oPick.PerformClick()
+                    End Sub)
+                s.Click("Button2_Click")
+                Assert.Equal("No data received", sBox)
+            Finally
+                oQuiet.Kill()
+                Environment.SetEnvironmentVariable("GPS_PORT_COM5", Nothing)
+            End Try
         End Using
     End Sub
 
