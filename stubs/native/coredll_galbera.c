@@ -105,6 +105,7 @@ typedef struct { int Length, DPMSVersion, PowerState; } VIDEO_POWER_MANAGEMENT;
 static int video_power_state = 1; /* VideoPowerOn */
 
 void *GetDC(void *hwnd) { (void)hwnd; return (void *)1; }
+int ReleaseDC(void *hwnd, void *hdc) { (void)hwnd; return hdc != NULL; }
 
 int ExtEscape(void *hdc, int escape, int cbIn, VIDEO_POWER_MANAGEMENT *in, int cbOut, VIDEO_POWER_MANAGEMENT *out)
 {

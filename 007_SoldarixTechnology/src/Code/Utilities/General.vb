@@ -37,6 +37,10 @@ Public Class DeviceVideoState
     Public Shared Function GetDC(ByVal hwnd As IntPtr) As IntPtr 'screen handle
     End Function
 
+    <DllImport("coredll", EntryPoint:="ReleaseDC")> _
+    Public Shared Function ReleaseDC(ByVal hwnd As IntPtr, ByVal hdc As IntPtr) As Int32
+    End Function
+
     ''' <summary>
     ''' This overload sends the structure as input data and passes no output buffer.
     ''' </summary>
@@ -77,6 +81,7 @@ Public Class DeviceVideoState
             ' PowerState 0, which matches no VideoPowerState member, so WakeUpScreen then forces
             ' the screen on.
             ExtEscape(screenhandle, GETPOWERMANAGEMENT, 0, IntPtr.Zero, 12, powerSettings)
+            ReleaseDC(IntPtr.Zero, screenhandle)
             Return powerSettings.PowerState
         End Get
         Set(ByVal value As General.VideoPowerState)
@@ -88,6 +93,7 @@ Public Class DeviceVideoState
             powerSettings.DPMSVersion = 1
             powerSettings.PowerState = value
             ExtEscape(screenhandle, SETPOWERMANAGEMENT, powerSettings.Length, powerSettings, 0, IntPtr.Zero)
+            ReleaseDC(IntPtr.Zero, screenhandle)
         End Set
     End Property
 End Class
