@@ -17,8 +17,8 @@ namespace Soldarix
         private const string GET_TIME = @"SELECT [time_guid],[location_id],[supplier_guid],[user_guid],[user_type_id],[visit_type_id],[device_id],[login_date],[login_gps_longitude],[login_gps_latitude],[login_signature],[logoff_date],[logoff_gps_longitude],[logoff_gps_latitude],	[logoff_signature], [_MetadataID] FROM [tblTimes] WHERE [IsTombstone] = 0 and time_guid=@time_guid";
 
         /// <summary>
-        /// Returns at most 15 rows per call, and ResetDirtyAndDeleteTombstones clears the same
-        /// number. A backlog of 40 dirty rows therefore goes out over three rounds: 15, 15 and 10.
+        /// Returns at most 15 rows per call, and ResetDirtyAndDeleteTombstones clears those rows.
+        /// A backlog of 40 dirty rows therefore goes out over three rounds: 15, 15 and 10.
         /// </summary>
         private const string SELECT_CHANGED_TIMES = @"SELECT TOP (15) [time_guid],[location_id],[supplier_guid],[user_guid],[user_type_id],[visit_type_id],[device_id],[login_date],[login_gps_longitude],[login_gps_latitude],[login_signature],[logoff_date],[logoff_gps_longitude],[logoff_gps_latitude],	[logoff_signature], [IsTombstone], [_MetadataID] FROM [tblTimes] WHERE [IsTombstone] = 0 and IsDirty=1";
 
@@ -32,6 +32,11 @@ namespace Soldarix
         private const string UPDATE_TIMES = @"UPDATE [tblTimes] SET [location_id] = @location_id, [supplier_guid]=@supplier_guid, [user_guid]=@user_guid, [user_type_id]=@user_type_id, [visit_type_id]=@visit_type_id,[device_id]=@device_id,[login_date]=@login_date,[login_gps_longitude] =@login_gps_longitude,[login_gps_latitude]=@login_gps_latitude,[login_signature]=@login_signature,[logoff_date]=@logoff_date,[logoff_gps_longitude]=@logoff_gps_longitude,[logoff_gps_latitude]=@logoff_gps_latitude,[logoff_signature]=@logoff_signature, IsDirty=@IsDirty, [_MetadataID]=@MetadataId WHERE time_guid=@time_guid";
 
         private const string DELETE_TIMES = @"DELETE FROM [tblTimes] WHERE [_MetadataID]=@ID";
+
+        /// <summary>
+        /// The rows the last GetChanges returned, the ones ResetDirtyAndDeleteTombstones marks clean.
+        /// </summary>
+        private readonly System.Collections.Generic.List<Guid> _changedTimes = new System.Collections.Generic.List<Guid>();
 
         #region Constructors
         /// <summary>
@@ -51,8 +56,8 @@ namespace Soldarix
 
         /// <summary>
         /// Runs after a batch of changes has been handed over. Tombstoned rows are removed for
-        /// good, then up to 15 dirty rows are marked clean. Any failure rolls back both steps and
-        /// rethrows.
+        /// good, then the rows the last GetChanges returned are marked clean. Any failure rolls
+        /// back both steps and rethrows.
         /// </summary>
         public override void ResetDirtyAndDeleteTombstones()
         {
@@ -69,13 +74,14 @@ namespace Soldarix
                         deleteTombstonesComm.Connection = GetSqlCeConnection();
                         deleteTombstonesComm.ExecuteNonQuery();
                     }
-                    // The subquery uses the same filter and TOP (15) limit as
-                    // SELECT_CHANGED_TIMES. Keep the two in step so that the rows cleared here are
-                    // the batch GetChanges returned, and the next call returns the next batch.
-                    var resetDirtyString = "UPDATE [tblTimes] SET [IsDirty]=0 WHERE [time_guid] In (SELECT TOP (15) time_guid FROM [tblTimes] WHERE [IsTombstone] = 0 and IsDirty=1)";
+                    // Only the batch GetChanges returned is cleared, so the next call returns the
+                    // next batch and a row made dirty since then waits for it.
+                    var resetDirtyString = "UPDATE [tblTimes] SET [IsDirty]=0 WHERE [time_guid]=@time_guid";
+                    foreach (Guid time_guid in _changedTimes)
                     using (var resetDirtyComm = new SqlCeCommand())
                     {
                         resetDirtyComm.CommandText = resetDirtyString;
+                        resetDirtyComm.Parameters.AddWithValue("@time_guid", time_guid);
                         resetDirtyComm.Connection = GetSqlCeConnection();
                         var rows = resetDirtyComm.ExecuteNonQuery();
                     }
@@ -107,6 +113,7 @@ namespace Soldarix
                     // false.
                     using (SqlCeCommand comm = new SqlCeCommand(SELECT_CHANGED_TIMES, GetSqlCeConnection()))
                     {
+                        _changedTimes.Clear();
                         SqlCeDataReader rdr = comm.ExecuteReader();
                         while (rdr.Read())
                         {
@@ -140,6 +147,7 @@ namespace Soldarix
                                 newEntity.logoff_signature = (byte[])rdr["logoff_signature"];
 
                             returnEntities.Add(newEntity);
+                            _changedTimes.Add(newEntity.time_guid);
                         }
                     }
                 }

@@ -265,6 +265,16 @@ namespace CSharpTests
             foreach (SqlCEHandler h in handlers)
                 h.ResetDirtyAndDeleteTombstones();
             Assert.All(handlers, h => Assert.Empty(h.GetChanges(Guid.Empty)));
+
+            // A visit signed out between GetChanges and the reset is not cleared with the batch of 15.
+            for (int i = 0; i < 16; i++)
+                times.AddTimes(Visit(Guid.NewGuid(), 1, DateTime.Now), true);
+            Assert.Equal(15, times.GetChanges(Guid.Empty).Count());
+            tblTimes signOut = Visit(user.user_guid, 1, DateTime.Now);
+            signOut.logoff_date = DateTime.Now;
+            times.AddTimes(signOut, true);
+            times.ResetDirtyAndDeleteTombstones();
+            Assert.Contains(times.GetChanges(Guid.Empty).Cast<tblTimes>(), t => t.user_guid == user.user_guid);
         }
 
         [Fact]
