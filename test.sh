@@ -4,6 +4,9 @@
 set -u
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
+# Mono starts with one thread-pool worker per core; on two cores the first web request can deadlock in
+# its ServicePointScheduler while the other workers are blocked reading the stand-ins' output.
+export MONO_THREADS_PER_CPU=8
 stubs/registry-seed.sh || exit 1
 dotnet build Soldarix.sln -nologo -v q -clp:ErrorsOnly || exit 1
 runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
