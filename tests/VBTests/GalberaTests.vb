@@ -142,7 +142,7 @@ Public Class GalberaTests
 
             ' The serial test on COM5, where nothing comes in before the connect wait ends (a byte only after 15 s).
             Dim sQuiet As String = s.ExportDir & "/quiet"
-            Dim oQuiet As Diagnostics.Process = Diagnostics.Process.Start("socat", "pty,link=" & sQuiet & ",raw,echo=0 SYSTEM:'sleep 15; printf A; sleep 60'")
+            Dim oQuiet As Diagnostics.Process = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("socat", "pty,link=" & sQuiet & ",raw,echo=0 SYSTEM:'timeout 15 cat; printf A; cat'") With {.UseShellExecute = False})
             Environment.SetEnvironmentVariable("GPS_PORT_COM5", sQuiet)
             Try
                 GalberaSession.Pump(Function() File.Exists(sQuiet))
