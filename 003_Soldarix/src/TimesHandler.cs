@@ -75,7 +75,7 @@ namespace Soldarix
                         deleteTombstonesComm.ExecuteNonQuery();
                     }
                     // Only the batch GetChanges returned is cleared, so the next call returns the
-                    // next batch and a row made dirty since then waits for it.
+                    // next batch, and a row outside the batch made dirty since then waits for it.
                     var resetDirtyString = "UPDATE [tblTimes] SET [IsDirty]=0 WHERE [time_guid]=@time_guid";
                     foreach (Guid time_guid in _changedTimes)
                     using (var resetDirtyComm = new SqlCeCommand())
